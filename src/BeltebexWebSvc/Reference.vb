@@ -594,4 +594,25 @@ Namespace BeltebexWebSvc
         End Property
     End Class
     
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub PingTrimCompletedEventHandler(ByVal sender As Object, ByVal e As PingTrimCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub PingDealerCompletedEventHandler(ByVal sender As Object, ByVal e As PingDealerCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub pingDealerLocatorCompletedEventHandler(ByVal sender As Object, ByVal e As pingDealerLocatorCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub pingAffinityCompletedEventHandler(ByVal sender As Object, ByVal e As pingAffinityCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub POXPostCompletedEventHandler(ByVal sender As Object, ByVal e As POXPostCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub PostCompletedEventHandler(ByVal sender As Object, ByVal e As PostCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub pullLeadStatusCompletedEventHandler(ByVal sender As Object, ByVal e As pullLeadStatusCompletedEventArgs)
+    
 End Namespace

@@ -451,4 +451,13 @@ Namespace DTX
             End Get
         End Property
     End Class
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053")>  _
+    Public Delegate Sub NEWCAR_SellGXCompletedEventHandler(ByVal sender As Object, ByVal e As NEWCAR_SellGXCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053")>  _
+    Public Delegate Sub PlaceCompletedEventHandler(ByVal sender As Object, ByVal e As PlaceCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053")>  _
+    Public Delegate Sub NEWCAR_SellGX_ADFCompletedEventHandler(ByVal sender As Object, ByVal e As NEWCAR_SellGX_ADFCompletedEventArgs)
+    
 End Namespace

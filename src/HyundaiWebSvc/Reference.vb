@@ -215,4 +215,10 @@ Namespace HyundaiWebSvc
             End Get
         End Property
     End Class
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053")>  _
+    Public Delegate Sub ProcessMessageCompletedEventHandler(ByVal sender As Object, ByVal e As ProcessMessageCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053")>  _
+    Public Delegate Sub ProcessMessageExtCompletedEventHandler(ByVal sender As Object, ByVal e As ProcessMessageExtCompletedEventArgs)
+    
 End Namespace

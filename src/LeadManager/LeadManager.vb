@@ -924,4 +924,61 @@ Namespace LeadManager
         End Function
     End Class
     
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub GetLeadInfoCompletedEventHandler(ByVal sender As Object, ByVal e As GetLeadInfoCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub SaveLeadInfoCompletedEventHandler(ByVal sender As Object, ByVal e As SaveLeadInfoCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub GetADFLeadCompletedEventHandler(ByVal sender As Object, ByVal e As GetADFLeadCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub GetTradeViewsCompletedEventHandler(ByVal sender As Object, ByVal e As GetTradeViewsCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub GetCustomParamByDealerCDCompletedEventHandler(ByVal sender As Object, ByVal e As GetCustomParamByDealerCDCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub GetCustomParamByProfileIDCompletedEventHandler(ByVal sender As Object, ByVal e As GetCustomParamByProfileIDCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub GetVYTCustomParamByVYTIDCompletedEventHandler(ByVal sender As Object, ByVal e As GetVYTCustomParamByVYTIDCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub GetVYTCustomParamServicesByLeadIDCompletedEventHandler(ByVal sender As Object, ByVal e As GetVYTCustomParamServicesByLeadIDCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub SaveVYTCustomParamInfosCompletedEventHandler(ByVal sender As Object, ByVal e As SaveVYTCustomParamInfosCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub GetAssignedDealerCompletedEventHandler(ByVal sender As Object, ByVal e As GetAssignedDealerCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub ProcessLeadsCompletedEventHandler(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub ProcessNextLeadCompletedEventHandler(ByVal sender As Object, ByVal e As ProcessNextLeadCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub GetAppraisalForLeadCompletedEventHandler(ByVal sender As Object, ByVal e As GetAppraisalForLeadCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub ProcessLeadDispositionCompletedEventHandler(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub GetLeadInsightCompletedEventHandler(ByVal sender As Object, ByVal e As GetLeadInsightCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub GetTaxSavingsCompletedEventHandler(ByVal sender As Object, ByVal e As GetTaxSavingsCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub GetLeadInsightLinkCompletedEventHandler(ByVal sender As Object, ByVal e As GetLeadInsightLinkCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub GetLeadTypeByLeadTypeIDCompletedEventHandler(ByVal sender As Object, ByVal e As GetLeadTypeByLeadTypeIDCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub SaveSurveyInfoCompletedEventHandler(ByVal sender As Object, ByVal e As SaveSurveyInfoCompletedEventArgs)
+    
 End Namespace

@@ -135,4 +135,37 @@ Namespace Miveren_BeltebexADF
         End Property
     End Class
     
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code")>  _
+    Public Class GetADFCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+        
+        Private results() As Object
+        
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+        
+        Public ReadOnly Property Result() As adf
+            Get
+                Me.RaiseExceptionIfNecessary
+                Return CType(Me.results(0),adf)
+            End Get
+        End Property
+    End Class
+    
+    ''' <summary>
+    ''' The ADF prospect of this service is the one AutoADF describes.
+    ''' </summary>
+    <System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://www.miveren.com")>  _
+    Public Class Prospect
+        Inherits AutoADF.prospect
+    End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub GetADFCompletedEventHandler(ByVal sender As Object, ByVal e As GetADFCompletedEventArgs)
+    
 End Namespace

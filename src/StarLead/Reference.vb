@@ -1178,4 +1178,7 @@ Namespace StarLead
         End Property
     End Class
     
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.4927")>  _
+    Public Delegate Sub GetSalesLeadCompletedEventHandler(ByVal sender As Object, ByVal e As GetSalesLeadCompletedEventArgs)
+    
 End Namespace

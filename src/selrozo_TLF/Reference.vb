@@ -1645,4 +1645,10 @@ Namespace selrozo_TLF
         End Property
     End Class
     
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub STARProcessSalesLeadRequestCompletedEventHandler(ByVal sender As Object, ByVal e As STARProcessSalesLeadRequestCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
+    Public Delegate Sub STARProcessSalesLeadXMLRequestCompletedEventHandler(ByVal sender As Object, ByVal e As STARProcessSalesLeadXMLRequestCompletedEventArgs)
+    
 End Namespace
