@@ -36,8 +36,8 @@ Public Class WebClientRequest
         If objFields.Count = 0 Then objBody.Append(strData)
         For intIndex = 0 To objFields.Count - 1
             Dim intStart As Integer = objFields(intIndex).Index + objFields(intIndex).Length
-            Dim intEnd As Integer = IIf(intIndex < objFields.Count - 1, objFields(intIndex + 1).Index, strData.Length)
-            objBody.Append(objFields(intIndex).Value & System.Web.HttpUtility.UrlEncode(strData.Substring(intStart, intEnd - intStart)))
+            Dim intEnd As Integer = If(intIndex < objFields.Count - 1, objFields(intIndex + 1).Index, strData.Length)
+            objBody.Append(objFields(intIndex).Value & System.Net.WebUtility.UrlEncode(strData.Substring(intStart, intEnd - intStart)))
         Next
         Return SendRequest(strURL, objBody.ToString, strContentType, intTimeout, strTransId, strDealerId, strMethod)
     End Function

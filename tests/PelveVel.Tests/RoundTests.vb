@@ -42,6 +42,7 @@ Public Class RoundTests
 
         Assert.Equal(1, CInt(Lead(fresh)("posttries")))
         Assert.Equal("5100001", Lead(fresh)("dealercode"))
+        Assert.True(IsDBNull(Lead(fresh)("leaddisposition")))
         ' MaxTries reached: the next dealer takes the lead with a full set of tries.
         Assert.Equal("5100002", Lead(tried)("dealercode"))
         Assert.Equal(0, CInt(Lead(tried)("posttries")))
