@@ -100,7 +100,7 @@ Public Class TradePosting
                 Dim myRow1 As DataRow = myDS.Tables(0).Rows(0)
 
                 If myRow1.Table.Rows.Count > 0 Then
-                    Dim selectedDate As String = Format(CDate(myDS.Tables(0).Rows(0)("selecteddate").ToString()), "dddd, MMM d, yyyy t")
+                    Dim selectedDate As String = Format(CDate(myDS.Tables(0).Rows(0)("selecteddate").ToString()), "dddd, MMM d, yyyy h:mm tt")
                     myADFObject.prospect.vehicle1.comments = myADFObject.prospect.vehicle1.comments & "  [Appointment]: IMPORTANT, This customer has requested an appointment at the dealership on " & selectedDate & ". Please contact them ASAP to confirm "
                     comments = " Customer requested an APPOINTMENT on " & selectedDate & ". Please contact them ASAP to confirm " & myADFObject.prospect.vehicle1.comments
 

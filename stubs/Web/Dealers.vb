@@ -115,9 +115,9 @@ Public Module Dealers
                        If "" & fields(field) <> "" Then Return fields(field).Trim
                        Return Regex.Match(text, pattern & "\s*([^<]*?)\s*<", RegexOptions.IgnoreCase).Groups(1).Value
                    End Function
-        If find("fname", "<name part=""first"">") = "" Then Return "first name missing"
-        If find("lname", "<name part=""last"">") = "" Then Return "last name missing"
-        If find("email", "<email>") = "" And find("phone", "<phone[^>]*>") = "" Then Return "no e-mail or phone"
+        If find("fname", "(?:<name part=""first"">|<GivenName>)") = "" Then Return "first name missing"
+        If find("lname", "(?:<name part=""last"">|<FamilyName>)") = "" Then Return "last name missing"
+        If find("email", "<e(?:mail|MailAddress)>") = "" And find("phone", "<phone[^>]*>") = "" Then Return "no e-mail or phone"
         Return ""
     End Function
 
