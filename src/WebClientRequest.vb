@@ -37,7 +37,7 @@ Public Class WebClientRequest
         For intIndex = 0 To objFields.Count - 1
             Dim intStart As Integer = objFields(intIndex).Index + objFields(intIndex).Length
             Dim intEnd As Integer = If(intIndex < objFields.Count - 1, objFields(intIndex + 1).Index, strData.Length)
-            objBody.Append(objFields(intIndex).Value & System.Net.WebUtility.UrlEncode(strData.Substring(intStart, intEnd - intStart)))
+            objBody.Append(objFields(intIndex).Value & WebUtility.UrlEncode(strData.Substring(intStart, intEnd - intStart)))
         Next
         Return SendRequest(strURL, objBody.ToString, strContentType, intTimeout, strTransId, strDealerId, strMethod)
     End Function
@@ -64,7 +64,7 @@ Public Class WebClientRequest
         Dim objClient As New WebClient
         Try
             WriteDebugLog("FormPost", strTransId, strDealerId, strData)
-            If strParameterName <> "" Then strData = strParameterName & "=" & System.Web.HttpUtility.UrlEncode(strData)
+            If strParameterName <> "" Then strData = strParameterName & "=" & WebUtility.UrlEncode(strData)
             If blnDefaultCredentials Then
                 objClient.UseDefaultCredentials = True
             Else

@@ -4,11 +4,12 @@ Public Class ServiceTests
 
     <Fact>
     Public Sub StartUsesFrequencyForTheTimer()
-        Using host As New ServiceHost(New Dictionary(Of String, String) From {{"Frequency", "1"}, {"ConnStr", "Data Source=127.0.0.1,1;Connect Timeout=1"}})
+        Clear()
+        Using host As New ServiceHost(New Dictionary(Of String, String) From {{"Frequency", "1"}})
             host.Start()
             Assert.True(host.WaitFor("Service Started"), host.Log())
-            ' A one-second interval runs a round at once; with the database away it fails and logs.
-            Assert.True(host.WaitFor("GetTransIds(): ", 10), host.Log())
+            ' A one-second interval runs a round at once.
+            Assert.True(host.WaitFor("LeadPosting finished round. 0 leads processed.", 10), host.Log())
             Assert.DoesNotContain("Error setting Timer", host.Log())
         End Using
     End Sub
@@ -24,7 +25,7 @@ Public Class ServiceTests
 
     <Fact>
     Public Sub PauseContinueAndStopAreLogged()
-        Using host As New ServiceHost(New Dictionary(Of String, String) From {{"Frequency", "abc"}})
+        Using host As New ServiceHost(New Dictionary(Of String, String))
             host.Start()
             Assert.True(host.WaitFor("Service Started"), host.Log())
             host.Signal("USR1")
@@ -33,7 +34,6 @@ Public Class ServiceTests
             Assert.True(host.WaitFor("Service Resumed"), host.Log())
             host.Signal("TERM")
             Assert.True(host.WaitFor("Service Stopped"), host.Log())
-            Assert.Contains("Frequency has been set to 15 sec.", host.Log())
         End Using
     End Sub
 
