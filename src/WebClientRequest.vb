@@ -30,16 +30,10 @@ Public Class WebClientRequest
     ''' "a=b+c&amp;d=e".
     ''' </summary>
     Public Function WebRequestPost(ByVal strURL As String, ByVal strData As String, ByVal strContentType As String, ByVal intTimeout As Integer, ByVal strTransId As String, ByVal strDealerId As String, ByVal strMethod As String) As String
-        Dim objFields As MatchCollection = Regex.Matches(strData, "(^|&)[\w.\-]+=")
-        Dim objBody As New StringBuilder
-        Dim intIndex As Integer
-        If objFields.Count = 0 Then objBody.Append(strData)
-        For intIndex = 0 To objFields.Count - 1
-            Dim intStart As Integer = objFields(intIndex).Index + objFields(intIndex).Length
-            Dim intEnd As Integer = If(intIndex < objFields.Count - 1, objFields(intIndex + 1).Index, strData.Length)
-            objBody.Append(objFields(intIndex).Value & WebUtility.UrlEncode(strData.Substring(intStart, intEnd - intStart)))
-        Next
-        Return SendRequest(strURL, objBody.ToString, strContentType, intTimeout, strTransId, strDealerId, strMethod)
+        ' A value runs up to the next "&name=" or the end of the data.
+        Dim strBody As String = Regex.Replace(strData, "((?:^|&)[\w.\-]+=)(.*?)(?=&[\w.\-]+=|\z)",
+            Function(objField As Match) objField.Groups(1).Value & WebUtility.UrlEncode(objField.Groups(2).Value), RegexOptions.Singleline)
+        Return SendRequest(strURL, strBody, strContentType, intTimeout, strTransId, strDealerId, strMethod)
     End Function
 
     ''' <summary>
