@@ -293,13 +293,13 @@ Public Class Library
                             oSqlParameter.ParameterName = pParameters(lParam).spName
                             oSqlCommand.Parameters.Add(oSqlParameter)
                         Next
-                        oSqlParameter = New SqlParameter
-                        oSqlParameter.SqlDbType = SqlDbType.Int
-                        oSqlParameter.Direction = ParameterDirection.ReturnValue
-                        oSqlParameter.ParameterName = "rC"
-                        oSqlCommand.Parameters.Add(oSqlParameter)
-                        oSqlParameter = Nothing
                     End If
+                    oSqlParameter = New SqlParameter
+                    oSqlParameter.SqlDbType = SqlDbType.Int
+                    oSqlParameter.Direction = ParameterDirection.ReturnValue
+                    oSqlParameter.ParameterName = "rC"
+                    oSqlCommand.Parameters.Add(oSqlParameter)
+                    oSqlParameter = Nothing
                     oSqlCommand.ExecuteReader().Close()
                     lRecsAffected = oSqlCommand.Parameters("rC").Value
                     Return lRecsAffected
@@ -418,8 +418,9 @@ Public Class Library
                     sSQLstring = sSQLstring & " FROM " & pFilename
                 Else
                     sSQLstring = "SELECT * FROM " & pFilename
+                    sOrderBy = pOrderBy
                 End If
-                If pOrderBy.Length > 0 Then sSQLstring = sSQLstring & " ORDER BY " & sOrderBy & sSort
+                If sOrderBy.Length > 0 Then sSQLstring = sSQLstring & " ORDER BY " & sOrderBy & sSort
 
                 sConnectionstring = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & pFilenamePath & "; Extended Properties=""Text;HDR=NO;FORMAT=Delimited"""
                 oconnection = New OleDb.OleDbConnection(sConnectionstring)
@@ -428,6 +429,7 @@ Public Class Library
                 oDataset = New DataSet("CSVFiles")
                 oDataadapter.Fill(oDataset, pFilename)
 
+                oconnection.Close()
                 oconnection = Nothing
                 oDataadapter = Nothing
 
@@ -439,6 +441,7 @@ Public Class Library
                 SetError(ex.Message)
                 FillDatasetFromTextFile = Nothing
             Finally
+                If Not oconnection Is Nothing Then oconnection.Dispose()
                 Try
                     oDataset.Dispose()
                 Catch oEX As SqlException
@@ -981,6 +984,10 @@ Public Class Library
                 SetError(oEx.Message)
                 Return False
             Finally
+                ' The attachments are disposed first: not every runtime's MailMessage.Dispose closes
+                ' their files.
+                oSmtpMail.Attachments.Dispose()
+                oSmtpMail.Dispose()
                 oSmtpMail = Nothing
                 oSmtpClient = Nothing
             End Try
@@ -1051,6 +1058,10 @@ Public Class Library
                 AppendToFile = True
             Catch ex As Exception
                 SetError(ex.Message)
+                Try
+                    oFS.Close()
+                Catch oex As Exception
+                End Try
                 oFS = Nothing
                 oSW = Nothing
                 AppendToFile = False
@@ -1185,6 +1196,8 @@ Public Class Library
                 SetError(ex.Message)
                 sReturn = Nothing
             Finally
+                If Not oSR Is Nothing Then oSR.Close()
+                If Not oFS Is Nothing Then oFS.Close()
                 oFS = Nothing
                 oSR = Nothing
             End Try
@@ -1206,6 +1219,7 @@ Public Class Library
                 Return aData
             Catch ex As Exception
                 SetError(ex.Message)
+                oSR.Close()
                 Return Nothing
             End Try
         End Function
@@ -1289,7 +1303,7 @@ Public Class Library
                                     Optional ByVal AttributeValue As String = "", _
                                     Optional ByVal SaveAs As String = "") As Boolean
 
-            If XMLDocument.InnerText = "" Then
+            If XMLDocument.DocumentElement Is Nothing Then
                 Return False
             Else
                 Try
@@ -1559,6 +1573,7 @@ Public Class Library
             Try
                 BaseElement = XMLDocument.GetElementsByTagName(ParentName).Item(0)
                 Element = XMLDocument.GetElementsByTagName(NodeName).Item(Place)
+                If ParentName = "" Then BaseElement = Element.ParentNode
                 BaseElement.RemoveChild(Element)
             Catch ex As Exception
             End Try

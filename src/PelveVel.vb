@@ -7,6 +7,10 @@ Public Class PelveVel
     ''' Seconds between rounds. It is read again from Frequency before each round.
     ''' </summary>
     Public iTimerSeconds As Integer = 15
+    ''' <summary>
+    ''' Set while the service is paused or stopped, so a round that ends then leaves Timer1 off.
+    ''' </summary>
+    Private blnPaused As Boolean = False
 
 #Region " Component Designer generated code "
 
@@ -95,8 +99,8 @@ Public Class PelveVel
             EvLog.WriteEntry("Service Started")
 
         Catch typeInitEx As System.TypeInitializationException
-            ' Errors are logged and not rethrown, so the service still reports started even when
-            ' Timer1.Start was skipped.
+            ' Errors are logged and not rethrown. SetServiceParams falls back to 15 seconds for a bad
+            ' Frequency, so it does not land here.
             EvLog.WriteEntry("OnStart(): Init-Exception" & typeInitEx.Message, EventLogEntryType.Error)
         Catch ex As Exception
             EvLog.WriteEntry("OnStart(): " & ex.Message, EventLogEntryType.Error)
@@ -106,8 +110,9 @@ Public Class PelveVel
 
     Protected Overrides Sub OnStop()
         EvLog.WriteEntry("Service Stopped")
-        ' Stopping the timer does not cut short a round in progress. That round sets Enabled back
-        ' to True when it finishes.
+        ' Stopping the timer does not cut short a round in progress. That round leaves the timer
+        ' off when it finishes.
+        blnPaused = True
         Timer1.Stop()
 
     End Sub
@@ -115,12 +120,14 @@ Public Class PelveVel
     Protected Overrides Sub OnContinue()
         ' The interval is set again before the timer restarts.
         SetServiceParams()
+        blnPaused = False
         Timer1.Start()
         EvLog.WriteEntry("Service Resumed")
     End Sub
 
     Protected Overrides Sub OnPause()
-        ' Same as OnStop: a running round re-enables the timer at its end.
+        ' Same as OnStop: a running round leaves the timer off at its end.
+        blnPaused = True
         Timer1.Stop()
         EvLog.WriteEntry("Service Paused")
     End Sub
@@ -129,8 +136,8 @@ Public Class PelveVel
         ByVal e As System.Timers.ElapsedEventArgs) Handles Timer1.Elapsed
         Try
 
-            ' Disabled for the whole round so a slow round never overlaps the next tick. Only the
-            ' line after GetTransIds, or its own Catch, turns it back on.
+            ' Disabled for the whole round so a slow round never overlaps the next tick. The line
+            ' after GetTransIds, or a Catch, turns it back on unless the service was paused.
             Timer1.Enabled = False
             ' SetServiceParams reads the cached appSettings before the refresh below, so a changed
             ' Frequency applies one tick late.
@@ -142,10 +149,11 @@ Public Class PelveVel
 
             GetTransIds()
             ' enable the timer when all servicing is completed
-            Timer1.Enabled = True
+            Timer1.Enabled = Not blnPaused
 
         Catch ex As Exception
             EvLog.WriteEntry("Error " & ex.Message, EventLogEntryType.Warning)
+            Timer1.Enabled = Not blnPaused
 
         End Try
     End Sub
@@ -155,14 +163,15 @@ Public Class PelveVel
             ' Frequency is in seconds and converted implicitly. A missing or non-numeric value
             ' throws here and falls back to 15.
             iTimerSeconds = System.Configuration.ConfigurationManager.AppSettings.Item("Frequency").ToString
+            ' Example: Frequency=30 gives 30000 ms. A value of 0 or less makes this setter throw,
+            ' and so does a value above 2147483, whose product overflows Integer; both fall back
+            ' to 15 as well.
+            Timer1.Interval = iTimerSeconds * 1000
         Catch ex As Exception
             iTimerSeconds = 15
+            Timer1.Interval = iTimerSeconds * 1000
             EvLog.WriteEntry("Error setting Timer.  Frequency has been set to " & iTimerSeconds.ToString.Trim & " sec.", EventLogEntryType.Warning)
         End Try
-        ' Example: Frequency=30 gives 30000 ms. A value of 0 or less makes this setter throw, and
-        ' so does a value above 2147483, whose product overflows Integer. Both happen outside the
-        ' Try above.
-        Timer1.Interval = iTimerSeconds * 1000
     End Sub
 
     ''' <summary>
@@ -368,8 +377,8 @@ Public Class PelveVel
                             "MaxHours=" & MaxHours, EventLogEntryType.Information)
         Catch ExceptionErr As Exception
             ' GetTransIds returns normally after this Catch, so Timer1_Elapsed enables the timer
-            ' again as well.
-            Timer1.Enabled = True
+            ' again as well, unless the service was paused.
+            Timer1.Enabled = Not blnPaused
             EvLog.WriteEntry("GetTransIds(): " & ExceptionErr.Message, EventLogEntryType.Error)
             Dim objmail As New Library.Email
             ' One email per failed round; while the cause lasts, this repeats every tick.
@@ -452,7 +461,7 @@ Public Class PelveVel
                 lcSQLUpdate = "UPDATE trade WITH (UPDLOCK) SET kickout2=3, posttries=posttries+1, leadresponse='" & Replace(lcResult, "'", "''") & "' WHERE transid=" & strTransid
                 UpdateIdAsgn = m_Sql.ExecuteSql(lcSQLUpdate, Nothing, CommandType.Text, 120)
                 UpdateTradeDistribution(strTransid, strDealeridIn, "No coverage for this lead. This is a NOT SOLD lead")
-                Utility.sub_UpdateLeadCopyStatus(strTransid, toDealerId)
+                Utility.sub_UpdateLeadCopyStatus(strTransid, strDealeridIn)
 
                 'Mark lead as Not Saved.
                 lcSQLUpdate = "stp_LDPT_UpdateLeadDisposition " & strTransid & " ,'N'"
@@ -462,14 +471,14 @@ Public Class PelveVel
                 ' stay as they are.
                 lcSQLUpdate = "UPDATE trade WITH (UPDLOCK) SET leadresponse='" & Replace(lcResult, "'", "''") & "' WHERE transid=" & strTransid
                 UpdateIdAsgn = m_Sql.ExecuteSql(lcSQLUpdate, Nothing, CommandType.Text, 120)
-                Utility.sub_UpdateLeadCopyStatus(strTransid, toDealerId)
+                Utility.sub_UpdateLeadCopyStatus(strTransid, strDealeridIn)
             ElseIf toDealerId = "Special Case" Then
                 ' This is a special case called from GetTransId() when an empty XML is returned or when it fails creating the XML, in order not to assign the lead to the same Dealer
                 lcSQLUpdate = "UPDATE trade WITH (UPDLOCK) SET posttries = posttries + 1, leadresponse='" & Replace(lcResult, "'", "''") & "'  WHERE transid=" & strTransid
                 ' Reached only when redirectleadto holds the literal text "Special Case". The lead
                 ' keeps its dealer and gains one try.
                 UpdateIdAsgn = m_Sql.ExecuteSql(lcSQLUpdate, Nothing, CommandType.Text, 120)
-                Utility.sub_UpdateLeadCopyStatus(strTransid, toDealerId)
+                Utility.sub_UpdateLeadCopyStatus(strTransid, strDealeridIn)
             End If
         Catch ex As Exception
             RegisterSQLError(strTransid, "Error while assigning new dealer", ex.Message, strDealeridIn)

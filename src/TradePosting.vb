@@ -575,6 +575,7 @@ Public Class TradePosting
             End Using
             ' Get the response.
             Dim response As WebResponse = request.GetResponse()
+            response.Close()
 
             Dim PostData As String = ""
 
@@ -1365,7 +1366,7 @@ ChangePostDataExit:
         Try
 
             If pcDealer.StartsWith("1142") _
-                Or pcDealer.StartsWith("1121") Or pcDealer.StartsWith("1125") Or pcDealer.StartsWith("1142") Then
+                Or pcDealer.StartsWith("1121") Or pcDealer.StartsWith("1125") Or pcDealer.StartsWith("1126") Then
                 strSQL = " stp_ldpt_GetABTVehicleData " & SqlId(strTransId)
             ElseIf pcDealer.StartsWith("1119") Or pcDealer.StartsWith("1199") Then 'Public Warehouse and PPW
                 strSQL = " stp_ldpt_GetPWVehicleData " & SqlId(strTransId)
@@ -1609,9 +1610,9 @@ ChangePostDataExit:
 
             ar_Temp = Split(str_dealerEmailField, ";")
 
-            i = 0
             c = ar_Temp.Length
             For Each myRow In ds_temp.Tables(0).Rows
+                i = 0
 
                 Do While i < c And str_ToSendEmail = ""
                     If InStr(1, ar_Temp(i), myRow("str_email_domains")) Then
@@ -1738,10 +1739,10 @@ ChangePostDataExit:
         Try
             fnc_ParseResponse = False
 
+            ' Status tags are tried in this order. Tag case does not matter because
+            ' getXMLValue lower-cases both sides.
+            lcStatus = LCase(getXMLValue(lcResult, "<status>"))
             If lcStatus = "" Then
-                ' Status tags are tried in this order. Tag case does not matter because
-                ' getXMLValue lower-cases both sides.
-                lcStatus = LCase(getXMLValue(lcResult, "<status>"))
                 If lcStatus = "" Then
                     lcStatus = LCase(getXMLValue(lcResult, "<error_mesg>"))
                     If lcStatus = "" Then
@@ -1778,6 +1779,7 @@ ChangePostDataExit:
                     pcResult = getXMLValue(lcResult, "id")
                     If pcResult = "" Then
                         pcResult = getXMLValue(lcResult, "<TransactionID>")
+                        str_LeadDisposition = "A"
                     Else
                         str_LeadDisposition = "A"
                     End If
@@ -1874,7 +1876,7 @@ ChangePostDataExit:
                                 Dim newnodeldist As XmlNodeList = vcDoc.SelectNodes("//id")
 
                                 For Each newnode As XmlNode In newnodeldist
-                                    If newnode.Attributes("sequence").Value = 2 Then
+                                    If newnode.Attributes("sequence")?.Value = 2 Then
                                         pcResult = newnode.InnerXml
                                     End If
                                 Next
@@ -1883,7 +1885,7 @@ ChangePostDataExit:
                                 'When only the leaderror node is present, we are capturing the buyer rejection reason
                                 'in the error_mesg node and assigning the Submit Status node to error. 
                                 Dim parseReason As XmlNode = vcDoc.SelectSingleNode("//code")
-                                strMessage = parseReason.InnerXml
+                                If parseReason IsNot Nothing Then strMessage = parseReason.InnerXml
                                 pcResult = strMessage
                                 str_LeadDisposition = "R"
                             End If

@@ -149,8 +149,9 @@ Module Utility
             ' dollars, e.g. 12345.6 gives "$12,346".
             lcNewPrice = Format(CDbl(Trim(objDataRow("price").ToString)), "$###,##0")
             ' The setting is used as a Boolean, so it must hold a value VB can convert, such as
-            ' 0/1 or True/False.
-            If GetDealerAttribute(pcDealerCode, "pricerangeon") Then
+            ' 0/1 or True/False. An empty one, from a null or a failed lookup, counts as off.
+            Dim lcPriceRangeOn As String = GetDealerAttribute(pcDealerCode, "pricerangeon")
+            If lcPriceRangeOn <> "" AndAlso lcPriceRangeOn Then
                 lcPriceRange = ("Estimated Value" & Format(CDbl(Trim(objDataRow("price").ToString)), "$###,##0") & " - " & Format(CDbl(Trim(objDataRow("higherprice").ToString)), "$###,##0"))
             Else
                 lcPriceRange = ""
@@ -158,12 +159,12 @@ Module Utility
             currEquip = ProcessEquip(leadTransid, lcErrMsg)
             ' Any error text from the helper ends GenLead here with a False result.
             If lcErrMsg <> "" Then
-                lcErrMsg = pcErrMsg
+                pcErrMsg = lcErrMsg
                 Exit Function
             End If
             lcCondRep = ProcessCondRep(leadTransid, lcErrMsg)
             If lcErrMsg <> "" Then
-                lcErrMsg = pcErrMsg
+                pcErrMsg = lcErrMsg
                 Exit Function
             End If
 
@@ -374,8 +375,9 @@ Module Utility
 
             lcRouteEmail = ""
             ' The setting is used as a Boolean, so it must hold a value VB can convert, such as
-            ' 0/1 or True/False.
-            If GetDealerAttribute(pcDealerCode, "routeleadsperbrand") Then
+            ' 0/1 or True/False. An empty one, from a null or a failed lookup, counts as off.
+            Dim lcRouteLeadsPerBrand As String = GetDealerAttribute(pcDealerCode, "routeleadsperbrand")
+            If lcRouteLeadsPerBrand <> "" AndAlso lcRouteLeadsPerBrand Then
                 Try
                     ' LIKE '%make%' is a substring match, so an empty new make matches every row
                     ' for the dealer. The last matching row wins. If nothing matches, the dealer's
@@ -408,14 +410,14 @@ Module Utility
             loEmail = New Library.Email()
             ' A failure in this send is not caught here and reaches the caller instead of
             ' pcErrMsg.
-            loEmail.SendEmail(lcEmailFrom, lcSendTo, lcEmailSubject, lcCustInfo, lcBcc, Library.Email.Format.HTML, "", "")
+            loEmail.SendEmail(lcEmailFrom, lcSendTo, lcEmailSubject, lcCustInfo, lcBcc, Library.Email.Format.Text, "", "")
             Try
                 ' The test copy goes out only after the dealer e-mail and carries no bcc. If it
                 ' fails, GenLead returns False with pcErrMsg set, even though the dealer e-mail
                 ' was already sent.
                 If pcSendtoThisEmail <> "" Then
                     Dim objLeadPosting As New Library.Email()
-                    objLeadPosting.SendEmail(lcEmailFrom, pcSendtoThisEmail, lcEmailSubject, lcCustInfo, "", Library.Email.Format.HTML, "", "")
+                    objLeadPosting.SendEmail(lcEmailFrom, pcSendtoThisEmail, lcEmailSubject, lcCustInfo, "", Library.Email.Format.Text, "", "")
                 End If
             Catch ex As Exception
                 pcErrMsg = "An Exception has ocurred.  Method:" & Proc & "  TransID:" & pcTransId & vbCrLf & _

@@ -18,7 +18,8 @@ Public Class DealerRuleTests
 
     <Theory>
     <InlineData("5000001", "<r><status>accepted</status><id>L1</id></r>", "A", "L1")>
-    <InlineData("5000001", "<r><status>rejected</status><message>x</message></r>", "R", "Error: ")>
+    <InlineData("5000001", "<r><status>rejected</status><message>x</message></r>", "R", "Error: x")>
+    <InlineData("5000001", "<r><status>accepted</status><TransactionID>T9</TransactionID></r>", "A", "T9")>
     <InlineData("5000001", "<r><status>processing</status></r>", "P", "Processing")>
     <InlineData("5000001", "<r><status>received</status><leadnumber>N4</leadnumber></r>", "P", "N4")>
     <InlineData("5000001", "<r><status>failure</status><errordesc>no phone</errordesc></r>", "R", "no phone")>

@@ -92,7 +92,7 @@ Public Class DealerTests
         ' Refused for the empty first name: R where the dealer has no redirect, the next dealer otherwise.
         Assert.Equal("R", Lead(stays)("leaddisposition"))
         Assert.Equal("5999001", Lead(moves)("dealercode"))
-        Assert.Equal("Error: ", Distrib(moves, "5000001"))
+        Assert.Equal("Error: first name missing", Distrib(moves, "5000001"))
     End Sub
 
     ''' <summary>

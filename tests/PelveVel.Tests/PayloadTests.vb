@@ -154,7 +154,9 @@ Public Class PayloadTests
     <Fact>
     Public Sub AdfIsShapedByDealerPrefix()
         Clear()
-        Insert("CRMS", New Dictionary(Of String, Object) From {{"dealerid", "5300001"}, {"postURL", "x"}, {"postlead", 1}, {"Bl_CRM_post", 1}, {"str_email_domains", "crm.example"}})
+        For Each domain In {"other.example", "crm.example"}
+            Insert("CRMS", New Dictionary(Of String, Object) From {{"dealerid", "5300001"}, {"postURL", "x"}, {"postlead", 1}, {"Bl_CRM_post", 1}, {"str_email_domains", domain}})
+        Next
         Insert("LeadPostVehicleKey", New Dictionary(Of String, Object) From {{"newvehicleid", "NV1"}, {"PVC_id", "PVC1"}, {"PVC_desc", "Civic EX"}})
         AddDealer("5300001", "{#ADF#}", "emailleadtonotification", "a@x.example;sales@crm.example")
         AddDealer("5300002", "{#ADF#}", "prospect_vendor_vendorbrand", "{#NEWMAKE#}", "primary_prospect_source", "P1", "secondary_prospect_source", "S1")
@@ -187,6 +189,15 @@ Public Class PayloadTests
                 If fragment.StartsWith("!") Then Assert.DoesNotContain(fragment.Substring(1), adf) Else Assert.Contains(fragment, adf)
             Next
         Next
+    End Sub
+
+    <Fact>
+    Public Sub XmlNodeIsAddedToAnEmptyElementAndRemovedFromItsOwnParent()
+        Dim doc As New Xml.XmlDocument
+        doc.LoadXml("<adf><prospect/></adf>")
+        Assert.True(Global.PelveVel.Library.XML.AddNode("vehicle", "", doc, "prospect"))
+        Global.PelveVel.Library.XML.RemoveChildNode("vehicle", doc)
+        Assert.Equal("<adf><prospect></prospect></adf>", doc.OuterXml)
     End Sub
 
     <Fact>

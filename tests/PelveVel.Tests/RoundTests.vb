@@ -66,13 +66,18 @@ Public Class RoundTests
         End Using
         Dim sent = Directory.GetFiles(mail).Where(Function(f) File.GetLastWriteTime(f) >= before).Select(Function(f) File.ReadAllText(f))
         Assert.Contains(sent, Function(m) m.Contains("LeadPosting Error") AndAlso m.Contains(ConfigurationManager.AppSettings("EmailErrorsTo")))
+        ' A mail with an attached file lets go of the file once it is sent.
+        Dim attached As String = Path.GetTempFileName()
+        Assert.True(New Global.PelveVel.Library.Email().SendEmail("a@example.com", "b@example.com", "Attached", "See the file.", pAttachFile:=attached))
+        File.Open(attached, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
     End Sub
 
     <Fact>
     Public Sub RedirectBranchesForTheCurrentDealer()
         Clear()
-        Insert("dealers", New Dictionary(Of String, Object) From {{"dealerid", "5200001"}, {"redirectleadto", "redirectend"}})
-        Insert("dealers", New Dictionary(Of String, Object) From {{"dealerid", "5200002"}})
+        ' verifyproc 1: the current dealer keeps the lead's copy status.
+        Insert("dealers", New Dictionary(Of String, Object) From {{"dealerid", "5200001"}, {"redirectleadto", "redirectend"}, {"verifyproc", 1}})
+        Insert("dealers", New Dictionary(Of String, Object) From {{"dealerid", "5200002"}, {"verifyproc", 1}})
         Dim ending As String = AddLead("5200001", 1)
         Dim unrouted As String = AddLead("5200002", 1)
         Dim service As New Global.PelveVel.PelveVel
@@ -82,11 +87,13 @@ Public Class RoundTests
         Assert.Equal("5200001", Lead(ending)("dealercode"))
         Assert.Equal(2, CInt(Lead(ending)("posttries")))
         Assert.Equal("N", Lead(ending)("leaddisposition"))
+        Assert.Equal(1, CInt(Lead(ending)("leadstatus")))
         ' No redirect at all: only the response is kept.
         service.AssignNewDealer("5200002", unrouted, "refused")
         Assert.Equal("5200002", Lead(unrouted)("dealercode"))
         Assert.Equal(1, CInt(Lead(unrouted)("posttries")))
         Assert.Equal("refused", Lead(unrouted)("leadresponse"))
+        Assert.Equal(1, CInt(Lead(unrouted)("leadstatus")))
     End Sub
 
     <Fact>

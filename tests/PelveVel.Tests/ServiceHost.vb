@@ -45,9 +45,14 @@ Public Class ServiceHost
         Return String.Join(vbLf, Directory.GetFiles(logFolder, "*.log").OrderBy(Function(f) CInt(Path.GetFileNameWithoutExtension(f))).Select(Function(f) File.ReadAllText(f)))
     End Function
 
-    Public Function WaitFor(ByVal text As String, Optional ByVal seconds As Integer = 20) As Boolean
+    ''' <summary>How many times the text stands in the log.</summary>
+    Public Function Count(ByVal text As String) As Integer
+        Return System.Text.RegularExpressions.Regex.Matches(Log(), System.Text.RegularExpressions.Regex.Escape(text)).Count
+    End Function
+
+    Public Function WaitFor(ByVal text As String, Optional ByVal seconds As Integer = 20, Optional ByVal times As Integer = 1) As Boolean
         Dim until As Date = Now.AddSeconds(seconds)
-        Do Until Log().Contains(text)
+        Do Until Count(text) >= times
             If Now > until Then Return False
             Threading.Thread.Sleep(200)
         Loop

@@ -14,26 +14,50 @@ Public Class ServiceTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub StartWithoutFrequencyWarnsAndUsesFifteenSeconds()
-        Using host As New ServiceHost(New Dictionary(Of String, String) From {{"Frequency", Nothing}})
+    ''' <summary>A missing Frequency, and one the timer refuses, fall back to 15 seconds.</summary>
+    <Theory>
+    <InlineData(Nothing)>
+    <InlineData("0")>
+    Public Sub StartWithoutFrequencyWarnsAndUsesFifteenSeconds(ByVal frequency As String)
+        Using host As New ServiceHost(New Dictionary(Of String, String) From {{"Frequency", frequency}})
             host.Start()
             Assert.True(host.WaitFor("Service Started"), host.Log())
             Assert.Contains("Error setting Timer.  Frequency has been set to 15 sec.", host.Log())
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The service is paused while a round waits on a database that never answers: that round ends,
+    ''' and the next one runs only after the service continues.
+    ''' </summary>
     <Fact>
     Public Sub PauseContinueAndStopAreLogged()
-        Using host As New ServiceHost(New Dictionary(Of String, String))
+        Dim silent As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        silent.Start()
+        Dim connStr As String = "Data Source=127.0.0.1," & CType(silent.LocalEndpoint, Net.IPEndPoint).Port & ";Connect Timeout=4"
+        Using host As New ServiceHost(New Dictionary(Of String, String) From {{"Frequency", "1"}, {"ConnStr", connStr}})
             host.Start()
             Assert.True(host.WaitFor("Service Started"), host.Log())
+            Threading.Thread.Sleep(2000)
             host.Signal("USR1")
             Assert.True(host.WaitFor("Service Paused"), host.Log())
+            Assert.True(host.WaitFor("GetTransIds(): "), host.Log())
+            Threading.Thread.Sleep(3000)
+            Assert.Equal(1, host.Count("GetTransIds(): "))
             host.Signal("USR2")
             Assert.True(host.WaitFor("Service Resumed"), host.Log())
+            Assert.True(host.WaitFor("GetTransIds(): ", times:=2), host.Log())
             host.Signal("TERM")
             Assert.True(host.WaitFor("Service Stopped"), host.Log())
+        End Using
+        silent.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub RoundThatFailsBeforeItsTryStillRunsAgain()
+        Using host As New ServiceHost(New Dictionary(Of String, String) From {{"Frequency", "1"}, {"PastDays", "x"}})
+            host.Start()
+            Assert.True(host.WaitFor("Error Conversion", times:=2), host.Log())
         End Using
     End Sub
 
