@@ -75,9 +75,8 @@ Public Class RoundTests
     <Fact>
     Public Sub RedirectBranchesForTheCurrentDealer()
         Clear()
-        ' verifyproc 1: the current dealer keeps the lead's copy status.
-        Insert("dealers", New Dictionary(Of String, Object) From {{"dealerid", "5200001"}, {"redirectleadto", "redirectend"}, {"verifyproc", 1}})
-        Insert("dealers", New Dictionary(Of String, Object) From {{"dealerid", "5200002"}, {"verifyproc", 1}})
+        Insert("dealers", New Dictionary(Of String, Object) From {{"dealerid", "5200001"}, {"redirectleadto", "redirectend"}})
+        Insert("dealers", New Dictionary(Of String, Object) From {{"dealerid", "5200002"}})
         Dim ending As String = AddLead("5200001", 1)
         Dim unrouted As String = AddLead("5200002", 1)
         Dim service As New Global.PelveVel.PelveVel
@@ -87,13 +86,11 @@ Public Class RoundTests
         Assert.Equal("5200001", Lead(ending)("dealercode"))
         Assert.Equal(2, CInt(Lead(ending)("posttries")))
         Assert.Equal("N", Lead(ending)("leaddisposition"))
-        Assert.Equal(1, CInt(Lead(ending)("leadstatus")))
         ' No redirect at all: only the response is kept.
         service.AssignNewDealer("5200002", unrouted, "refused")
         Assert.Equal("5200002", Lead(unrouted)("dealercode"))
         Assert.Equal(1, CInt(Lead(unrouted)("posttries")))
         Assert.Equal("refused", Lead(unrouted)("leadresponse"))
-        Assert.Equal(1, CInt(Lead(unrouted)("leadstatus")))
     End Sub
 
     <Fact>

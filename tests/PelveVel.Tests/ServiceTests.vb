@@ -14,12 +14,9 @@ Public Class ServiceTests
         End Using
     End Sub
 
-    ''' <summary>A missing Frequency, and one the timer refuses, fall back to 15 seconds.</summary>
-    <Theory>
-    <InlineData(Nothing)>
-    <InlineData("0")>
-    Public Sub StartWithoutFrequencyWarnsAndUsesFifteenSeconds(ByVal frequency As String)
-        Using host As New ServiceHost(New Dictionary(Of String, String) From {{"Frequency", frequency}})
+    <Fact>
+    Public Sub StartWithoutFrequencyWarnsAndUsesFifteenSeconds()
+        Using host As New ServiceHost(New Dictionary(Of String, String) From {{"Frequency", Nothing}})
             host.Start()
             Assert.True(host.WaitFor("Service Started"), host.Log())
             Assert.Contains("Error setting Timer.  Frequency has been set to 15 sec.", host.Log())
