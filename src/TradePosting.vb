@@ -1743,21 +1743,19 @@ ChangePostDataExit:
             ' getXMLValue lower-cases both sides.
             lcStatus = LCase(getXMLValue(lcResult, "<status>"))
             If lcStatus = "" Then
+                lcStatus = LCase(getXMLValue(lcResult, "<error_mesg>"))
                 If lcStatus = "" Then
-                    lcStatus = LCase(getXMLValue(lcResult, "<error_mesg>"))
+                    lcStatus = LCase(getXMLValue(lcResult, "<LeadSubmitStatus>"))
+                    strMessage = getXMLValue(lcResult, "<FriendlyErrorDescription>")
                     If lcStatus = "" Then
-                        lcStatus = LCase(getXMLValue(lcResult, "<LeadSubmitStatus>"))
-                        strMessage = getXMLValue(lcResult, "<FriendlyErrorDescription>")
-                        If lcStatus = "" Then
-                            lcStatus = LCase(getXMLValue(lcResult, "<majorReturnCode>"))
-                        End If
-                        If lcStatus = "" Then
-                            lcStatus = LCase(getXMLValue(lcResult, "<error_msg>"))
-                            strMessage = getXMLValue(lcResult, "<error_msg>")
-                            ' With no status tag at all the disposition is preset to "R". A later
-                            ' branch that sets nothing leaves it.
-                            str_LeadDisposition = "R"
-                        End If
+                        lcStatus = LCase(getXMLValue(lcResult, "<majorReturnCode>"))
+                    End If
+                    If lcStatus = "" Then
+                        lcStatus = LCase(getXMLValue(lcResult, "<error_msg>"))
+                        strMessage = getXMLValue(lcResult, "<error_msg>")
+                        ' With no status tag at all the disposition is preset to "R". A later
+                        ' branch that sets nothing leaves it.
+                        str_LeadDisposition = "R"
                     End If
                 End If
             Else
