@@ -51,9 +51,10 @@ Public Module Database
 
     ''' <summary>Runs one round as the timer does and returns the log entries it wrote.</summary>
     Public Function RunRound() As String
+        ' The service is made first: on a new machine its constructor creates the log.
+        Dim service As New Global.PelveVel.PelveVel
         Dim log As New EventLog("LeadPosting")
         Dim before As Integer = log.Entries.Count
-        Dim service As New Global.PelveVel.PelveVel
         service.GetTransIds()
         log = New EventLog("LeadPosting")
         Return String.Join(vbLf, log.Entries.Cast(Of EventLogEntry).Skip(before).Select(Function(e) e.Message))
