@@ -10,6 +10,171 @@ Imports System.Xml.Serialization
 
 Namespace LeadManager
     
+    ''' <summary>
+    ''' Completion data for the asynchronous GetLeadInfo call. Result is valid only when Error is
+    ''' Nothing and Cancelled is False.
+    ''' </summary>
+    <System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420"),  _
+     System.ComponentModel.DesignerCategoryAttribute("code")>  _
+    Public Class GetLeadInfoCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+        
+        Private results() As Object
+        
+        ''' <summary>
+        ''' The constructor is Friend, so only this assembly can create these arguments. Error,
+        ''' Cancelled and UserState are kept by the base AsyncCompletedEventArgs.
+        ''' </summary>
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            ' This keeps a reference to the caller's array, not a copy. Later writes to that array
+            ' show through Result.
+            Me.results = results
+        End Sub
+        
+        ''' <summary>
+        ''' Reading Result calls RaiseExceptionIfNecessary before it touches the results. If the
+        ''' call failed, this throws a TargetInvocationException that wraps Error. If the call was
+        ''' cancelled, it throws InvalidOperationException. Check Error and Cancelled in the
+        ''' completed handler before reading Result.
+        ''' </summary>
+        Public ReadOnly Property Result() As LeadInfo
+            Get
+                Me.RaiseExceptionIfNecessary
+                ' Slot 0 holds the call's return value. The array needs at least one element, or
+                ' this throws IndexOutOfRangeException. A slot holding anything other than a
+                ' LeadInfo throws InvalidCastException, and Nothing comes back as Nothing.
+                Return CType(Me.results(0),LeadInfo)
+            End Get
+        End Property
+    End Class
+    
+    ''' <summary>
+    ''' Completion data for the asynchronous SaveLeadInfo call. Its Result is a Long taken from slot
+    ''' 0 of the results.
+    ''' </summary>
+    <System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420"),  _
+     System.ComponentModel.DesignerCategoryAttribute("code")>  _
+    Public Class SaveLeadInfoCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+        
+        Private results() As Object
+        
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+        
+        Public ReadOnly Property Result() As Long
+            Get
+                Me.RaiseExceptionIfNecessary
+                ' CType from Object follows the Visual Basic conversion rules, so a boxed Integer
+                ' or a numeric String also converts. A Nothing slot becomes 0 instead of throwing,
+                ' so a returned 0 cannot be told apart from a missing value here.
+                Return CType(Me.results(0),Long)
+            End Get
+        End Property
+    End Class
+    
+    ''' <summary>
+    ''' Completion data for the asynchronous GetADFLead call. Its Result is a String taken from slot
+    ''' 0 of the results.
+    ''' </summary>
+    <System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420"),  _
+     System.ComponentModel.DesignerCategoryAttribute("code")>  _
+    Public Class GetADFLeadCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+        
+        Private results() As Object
+        
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+        
+        Public ReadOnly Property Result() As String
+            Get
+                Me.RaiseExceptionIfNecessary
+                ' CType to String on an Object converts other values to text as well. Nothing
+                ' stays Nothing, so callers must handle a missing document.
+                Return CType(Me.results(0),String)
+            End Get
+        End Property
+    End Class
+    
+    <System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420"),  _
+     System.ComponentModel.DesignerCategoryAttribute("code")>  _
+    Public Class GetTradeViewsCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+        
+        Private results() As Object
+        
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+        
+        Public ReadOnly Property Result() As TradeView()
+            Get
+                Me.RaiseExceptionIfNecessary
+                ' An array cast only succeeds if the stored array's element type fits. A mismatch
+                ' throws InvalidCastException. Nothing comes back as Nothing, so handle it
+                ' separately from an empty array.
+                Return CType(Me.results(0),TradeView())
+            End Get
+        End Property
+    End Class
+    
+    <System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420"),  _
+     System.ComponentModel.DesignerCategoryAttribute("code")>  _
+    Public Class GetCustomParamByDealerCDCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+        
+        Private results() As Object
+        
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+        
+        Public ReadOnly Property Result() As CustomParam()
+            Get
+                Me.RaiseExceptionIfNecessary
+                ' The same conversion as in GetCustomParamByProfileIDCompletedEventArgs. The two
+                ' types differ only in which call raises them.
+                Return CType(Me.results(0),CustomParam())
+            End Get
+        End Property
+    End Class
+    
+    <System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420"),  _
+     System.ComponentModel.DesignerCategoryAttribute("code")>  _
+    Public Class GetCustomParamByProfileIDCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+        
+        Private results() As Object
+        
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+        
+        Public ReadOnly Property Result() As CustomParam()
+            Get
+                Me.RaiseExceptionIfNecessary
+                ' Nothing converts to Nothing, so the caller must handle both Nothing and an empty
+                ' array.
+                Return CType(Me.results(0),CustomParam())
+            End Get
+        End Property
+    End Class
+    
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _

@@ -1651,4 +1651,62 @@ Namespace selrozo_TLF
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
     Public Delegate Sub STARProcessSalesLeadXMLRequestCompletedEventHandler(ByVal sender As Object, ByVal e As STARProcessSalesLeadXMLRequestCompletedEventArgs)
     
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code")>  _
+    Public Class STARProcessSalesLeadRequestCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+        
+        Private results() As Object
+        
+        ''' <summary>
+        ''' Friend, so only code in this assembly creates it. The results array is the raw return of
+        ''' the invoke, with the operation's return value at index 0.
+        ''' </summary>
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+        
+        ''' <summary>
+        ''' This throws instead of returning Nothing when the call failed or was cancelled.
+        ''' RaiseExceptionIfNecessary raises TargetInvocationException wrapping Error, or
+        ''' InvalidOperationException on cancel, so handlers should check Error and Cancelled before
+        ''' reading Result.
+        ''' </summary>
+        Public ReadOnly Property Result() As STARResponse()
+            Get
+                Me.RaiseExceptionIfNecessary
+                Return CType(Me.results(0),STARResponse())
+            End Get
+        End Property
+    End Class
+    
+    ''' <summary>
+    ''' Same contract as STARProcessSalesLeadRequestCompletedEventArgs, but for the XML-request
+    ''' operation. Result throws in the same way on error or cancel.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code")>  _
+    Public Class STARProcessSalesLeadXMLRequestCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+        
+        Private results() As Object
+        
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+        
+        Public ReadOnly Property Result() As STARResponse()
+            Get
+                Me.RaiseExceptionIfNecessary
+                ' The cast assumes index 0 holds an STARResponse array. Nothing here checks the
+                ' array length first.
+                Return CType(Me.results(0),STARResponse())
+            End Get
+        End Property
+    End Class
+    
 End Namespace
