@@ -258,8 +258,8 @@ Namespace LeadManager
         Public ReadOnly Property Result() As Boolean
             Get
                 Me.RaiseExceptionIfNecessary
-                ' Under Option Strict Off, CType turns an Object holding Nothing into False, so a
-                ' missing value reads the same as False.
+                ' CType turns an Object holding Nothing into False, so a missing value reads the
+                ' same as False.
                 Return CType(Me.results(0),Boolean)
             End Get
         End Property

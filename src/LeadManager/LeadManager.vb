@@ -211,8 +211,9 @@ Namespace LeadManager
         End Function
         
         ''' <summary>
-        ''' The short overload passes Nothing as userState. Such calls can overlap freely but cannot
-        ''' be singled out by CancelAsync.
+        ''' The short overload passes Nothing as userState, and Nothing is one shared key. A second
+        ''' call through it while one is still pending completes with an ArgumentException in its
+        ''' Completed event's Error, and CancelAsync(Nothing) reaches the pending call.
         ''' </summary>
         Public Overloads Sub GetLeadInfoAsync(ByVal LeadID As Long, ByVal ServerID As Byte)
             Me.GetLeadInfoAsync(LeadID, ServerID, Nothing)
@@ -221,8 +222,9 @@ Namespace LeadManager
         ''' <summary>
         ''' Completion is posted back through the synchronization context that is current when this
         ''' method is called, so a call made on a UI thread raises its Completed event on that
-        ''' thread. A non-Nothing userState must not equal one that is still pending, or InvokeAsync
-        ''' throws ArgumentException. CancelAsync also uses userState to find the call.
+        ''' thread. A userState, Nothing included, must not equal one that is still pending, or the
+        ''' call completes with an ArgumentException in its Completed event's Error. CancelAsync
+        ''' also uses userState to find the call.
         ''' </summary>
         Public Overloads Sub GetLeadInfoAsync(ByVal LeadID As Long, ByVal ServerID As Byte, ByVal userState As Object)
             ' The callback delegate is created once, on the first async call of this operation,

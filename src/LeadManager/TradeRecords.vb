@@ -6,10 +6,10 @@ Imports System.Xml.Serialization
 Namespace LeadManager
     
     ''' <summary>
-    ''' This type is bound to the 2010/04 XML namespace, while every other record here uses 2008/04.
-    ''' Inside a CustomParamInfo, the child elements of oCustomParamService must therefore be in
-    ''' 2010/04. XmlSerializer skips elements in any other namespace and leaves these properties at
-    ''' their defaults: 0, False, Nothing and DateTime.MinValue.
+    ''' This type is bound to the 2010/04 XML namespace, while every other record in this file uses
+    ''' 2008/04. Inside a CustomParamInfo, the child elements of oCustomParamService must therefore
+    ''' be in 2010/04. XmlSerializer skips elements in any other namespace and leaves these
+    ''' properties at their defaults: 0, False, Nothing and DateTime.MinValue.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "2.0.50727.5420"),  _
      System.SerializableAttribute(),  _
@@ -17,7 +17,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2010/04")>  _
     Public Class CustomParamService
-        Inherits Object
         
         ''' <summary>
         ''' The class is marked Serializable, so runtime serializers store these private field
@@ -97,7 +96,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2008/04")>  _
     Public Class CustomParamInfo
-        Inherits Object
         
         Private leadIDField As Long
         
@@ -177,9 +175,9 @@ Namespace LeadManager
     End Class
     
     ''' <summary>
-    ''' Unlike FinanceInfo, this type's members start in lowercase: balPayment, leadID, wasChanged.
-    ''' Those exact spellings are its element names. The payment fields are Integer, so they hold
-    ''' only whole amounts.
+    ''' Unlike FinanceInfo, most of this type's members start in lowercase: balPayment, leadID,
+    ''' wasChanged. Those exact spellings are its element names. The payment fields are Integer, so
+    ''' they hold only whole amounts.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "2.0.50727.5420"),  _
      System.SerializableAttribute(),  _
@@ -187,7 +185,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2008/04")>  _
     Public Class Finance
-        Inherits Object
         
         ''' <summary>
         ''' Converting a Decimal or Double with CInt rounds half to even. For example, 249.5 becomes
@@ -292,7 +289,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2008/04")>  _
     Public Class FinanceInfo
-        Inherits Object
         
         Private serverIDField As Byte
         
@@ -391,7 +387,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2008/04")>  _
     Public Class LeadDistribution
-        Inherits Object
         
         Private distribIDField As Long
         
@@ -503,7 +498,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2008/04")>  _
     Public Class VehicleDesiredSupplied
-        Inherits Object
         
         Private leadIDField As Long
         
@@ -641,7 +635,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2008/04")>  _
     Public Class VehicleDesired
-        Inherits Object
         
         Private carTypeIDField As Integer
         
@@ -735,7 +728,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2008/04")>  _
     Public Class ConsumerPreference
-        Inherits Object
         
         Private leadIDField As Long
         
@@ -807,7 +799,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2008/04")>  _
     Public Class Condition
-        Inherits Object
         
         Private conditionGroupField As String
         
@@ -902,7 +893,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2008/04")>  _
     Public Class TradePrice
-        Inherits Object
         
         ''' <summary>
         ''' XmlSerializer writes DateTime according to its Kind. Utc values end in Z, Local values
@@ -1067,7 +1057,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2008/04")>  _
     Public Class Equipment
-        Inherits Object
         
         Private equipdescField As String
         
@@ -1168,7 +1157,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2008/04")>  _
     Public Class TradeInfoSupplied
-        Inherits Object
         
         Private leadIDField As Long
         
@@ -1270,7 +1258,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2008/04")>  _
     Public Class TradeInfo
-        Inherits Object
         
         Private leadIDField As Long
         
@@ -1442,7 +1429,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2008/04")>  _
     Public Class ConsumerComment
-        Inherits Object
         
         Private leadIDField As Long
         
@@ -1510,7 +1496,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2008/04")>  _
     Public Class Appt
-        Inherits Object
         
         Private leadIDField As Long
         
@@ -1567,7 +1552,6 @@ Namespace LeadManager
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://Miveren.Globals.Leads.DataTypes/2008/04")>  _
     Public Class TransDetails
-        Inherits Object
         
         Private sourceCDField As String
         

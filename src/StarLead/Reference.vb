@@ -19,8 +19,8 @@ Namespace StarLead
         
         ''' <summary>
         ''' This delegate is created on the first async call and reused after that. InvokeAsync
-        ''' invokes it through the synchronization context captured when the call started, so in
-        ''' this Windows Forms tool a call started on the UI thread completes on that thread.
+        ''' invokes it through the synchronization context captured when the call started, so
+        ''' a call started on the UI thread completes on that thread.
         ''' </summary>
         Private GetSalesLeadOperationCompleted As System.Threading.SendOrPostCallback
         

@@ -138,7 +138,7 @@ Namespace selrozo_TLF
         
         ''' <summary>
         ''' Passes Nothing as the user state, so the call cannot be told apart from other stateless
-        ''' calls in the Completed event or targeted by CancelAsync.
+        ''' calls in the Completed event.
         ''' </summary>
         Public Overloads Sub STARProcessSalesLeadRequestAsync(ByVal ProcessSalesLead As ProcessSalesLead)
             Me.STARProcessSalesLeadRequestAsync(ProcessSalesLead, Nothing)

@@ -9,11 +9,11 @@ Imports System.Xml.Serialization
 Namespace selrozo_TLF
     
     ''' <summary>
-    ''' One financing arrangement, reached from OwnedVehicle.CurrentFinancing. The XmlType namespace
-    ''' is the STAR namespace shared by every type in this file, and it also qualifies the child
-    ''' elements written for these properties. Incoming elements in another namespace are skipped
-    ''' without an error, so a namespace mismatch shows up as properties left Nothing, not as an
-    ''' exception.
+    ''' One financing arrangement, reached from OwnedVehicle.CurrentFinancing and Detail.Financing.
+    ''' The XmlType namespace is the STAR namespace shared by every type in this file, and it also
+    ''' qualifies the child elements written for these properties. Incoming elements in another
+    ''' namespace are skipped without an error, so a namespace mismatch shows up as properties left
+    ''' Nothing, not as an exception.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "2.0.50727.5420"),  _
      System.SerializableAttribute(),  _
