@@ -170,7 +170,7 @@ Public Class PelveVel
         Catch ex As Exception
             iTimerSeconds = 15
             Timer1.Interval = iTimerSeconds * 1000
-            EvLog.WriteEntry("Error setting Timer.  Frequency has been set to " & iTimerSeconds.ToString.Trim & " sec.", EventLogEntryType.Warning)
+            EvLog.WriteEntry("Error setting Timer.  Frequency has been set to " & iTimerSeconds.ToString & " sec.", EventLogEntryType.Warning)
         End Try
     End Sub
 
@@ -185,14 +185,13 @@ Public Class PelveVel
         Dim iResult As Integer, iLeadCount As Integer, newDealerid As String = "", lcSQL As String = "", UpdateId As Integer
         Dim strMessage As String = ""
         Dim strResult As String = ""
-        Dim objHttp As New WebClientRequest
         Dim lcIsNPL As Boolean
         Dim lcMyPostingData As New TradePosting
         Dim lcResultPost As Boolean = False
         Dim lcTransid As String = ""
-        Dim fr As String = ""   'String that tells if a record would be posted to a PING process or a POST process
+        Dim lcPingKey As String = ""   'Value from the ping that SendPostData receives as KEY
         Dim newyear As String = ""
-        Dim lcAgent As String = ""
+        Dim lcNewVehicleId As String = ""
         Dim lcZip As String = ""
         Dim lcPostTries As String = ""
         Dim lcVehMake As String = ""
@@ -200,7 +199,7 @@ Public Class PelveVel
         Dim lcVehStyle As String = ""
         Dim AMVehicleID As String = ""
         Dim lcNewStyleid As String = ""
-        Dim ABTConfirmationNumber As String = ""
+        Dim lcLeadDisposition As String = ""
         Dim MaxTries As String
         Dim MaxHours As String
         Dim PastDays As String
@@ -235,15 +234,15 @@ Public Class PelveVel
                 strResult = ""
                 lcNewStyleid = ""
                 lcHyperion = ""
-                fr = ""
-                ABTConfirmationNumber = ""
+                lcPingKey = ""
+                lcLeadDisposition = ""
                 lcTransid = dr("transid").ToString.Trim
                 newDealerid = dr("dealercode").ToString.Trim
                 newyear = dr("newyear").ToString.Trim
                 lcVehMake = dr("newmake").ToString.Trim
                 lcVehModel = dr("newmodel").ToString.Trim
                 lcVehStyle = dr("newstyle").ToString.Trim
-                lcAgent = IIf(IsDBNull(dr("NewVehicleId")), "", dr("NewVehicleId"))
+                lcNewVehicleId = IIf(IsDBNull(dr("NewVehicleId")), "", dr("NewVehicleId"))
                 lcZip = dr("zip").ToString.Trim
                 lcPostTries = dr("posttries").ToString.Trim
                 ' CBool on a NULL npl throws. Any exception in this loop ends the whole round at
@@ -257,44 +256,44 @@ Public Class PelveVel
                 ' StartsWith matches only at the front, so "395" does not catch "1395..." ids.
                 If newDealerid.StartsWith("1142") Or newDealerid.StartsWith("381") Or newDealerid.StartsWith("1143") Then
                     'GM - ABT
-                    iResult = PingABT(newDealerid, lcTransid, strMessage, lcAgent, lcZip, strResult, lcNewStyleid)
+                    iResult = PingABT(newDealerid, lcTransid, strMessage, lcNewVehicleId, lcZip, strResult, lcNewStyleid)
                     ' PingABT takes lcNewStyleid ByVal, so it comes back as the "" set at the top
                     ' of the loop.
-                    fr = ""
+                    lcPingKey = ""
 
                 ElseIf newDealerid.StartsWith("1119") Or newDealerid.StartsWith("1199") Then 'PW
-                    iResult = PingPW(newDealerid, lcTransid, strMessage, lcAgent, lcZip, strResult)
-                    fr = strMessage
+                    iResult = PingPW(newDealerid, lcTransid, strMessage, lcNewVehicleId, lcZip, strResult)
+                    lcPingKey = strMessage
 
                 ElseIf newDealerid.StartsWith("1198") Or newDealerid.StartsWith("1197") Or newDealerid.StartsWith("1196") Or newDealerid.StartsWith("1225") Or newDealerid.StartsWith("1195") Then 'DX
-                    iResult = PingDX(newDealerid, lcTransid, strMessage, newyear, lcAgent, lcZip, strResult, lcNewStyleid)
-                    fr = strMessage
+                    iResult = PingDX(newDealerid, lcTransid, strMessage, newyear, lcNewVehicleId, lcZip, strResult, lcNewStyleid)
+                    lcPingKey = strMessage
 
                 ElseIf newDealerid.StartsWith("395") Or newDealerid.StartsWith("1395") Then         'CG 
                     ' Arguments are positional here. lcNewStyleid lands in STCode, which PingCG
-                    ' does not set. fr lands in ConfCode, which receives the ref_id of an accepted
-                    ' ping.
-                    iResult = PingCG(lcTransid, lcVehModel, lcAgent, newyear, lcZip, newDealerid, strMessage, strResult, lcNewStyleid, fr)
+                    ' does not set. lcPingKey lands in ConfCode, which receives the ref_id of an
+                    ' accepted ping.
+                    iResult = PingCG(lcTransid, lcVehModel, lcNewVehicleId, newyear, lcZip, newDealerid, strMessage, strResult, lcNewStyleid, lcPingKey)
 
                 ElseIf newDealerid.StartsWith("1210") Then               'AM
-                    iResult = PingAM(newDealerid, lcTransid, strMessage, lcAgent, lcVehStyle, lcZip, strResult, AMVehicleID)
-                    ' fr carries a value from the ping into SendPostData. Here it is the vehicle
-                    ' id used in the ping; the branches that copy strMessage pass whatever the
-                    ' ping left there, such as an id or a reservation number.
-                    fr = AMVehicleID
+                    iResult = PingAM(newDealerid, lcTransid, strMessage, lcNewVehicleId, lcVehStyle, lcZip, strResult, AMVehicleID)
+                    ' lcPingKey carries a value from the ping into SendPostData. Here it is the
+                    ' vehicle id used in the ping; the branches that copy strMessage pass whatever
+                    ' the ping left there, such as an id or a reservation number.
+                    lcPingKey = AMVehicleID
 
                 ElseIf newDealerid.StartsWith("1250") Then              'Trilogy
                     ' strResult goes into an Optional ByVal parameter, so this ping answers only
-                    ' through strMessage, and fr stays "".
+                    ' through strMessage, and lcPingKey stays "".
                     iResult = PingTrilogy(newDealerid, lcTransid, newyear, lcVehMake, lcVehModel, lcVehStyle, lcZip, strMessage, strResult)
 
                 ElseIf newDealerid.StartsWith("3070") Or newDealerid.StartsWith("1116") Then   'BelteBex
                     iResult = PingBelteBex(lcTransid, newyear, lcVehMake, lcVehModel, lcVehStyle, lcZip, newDealerid, strMessage, strResult)
-                    fr = strMessage
+                    lcPingKey = strMessage
 
                 ElseIf newDealerid.StartsWith("1240") Then  'Volkswagen
                     iResult = PingVOL(lcTransid, newyear, lcVehMake, lcVehModel, lcVehStyle, lcZip, newDealerid, strMessage, strResult)
-                    fr = strMessage
+                    lcPingKey = strMessage
 
                 Else
                     ' No ping step exists for this dealer code. The lead is treated as accepted
@@ -313,7 +312,7 @@ Public Class PelveVel
                         EvLog.WriteEntry("SendPostData() Enter", EventLogEntryType.SuccessAudit)
                     End If
 
-                    lcResultPost = lcMyPostingData.SendPostData(newDealerid, lcTransid, lcAgent, strResult, ABTConfirmationNumber, lcNewStyleid, fr, "", lcIsNPL, lcFormatId)
+                    lcResultPost = lcMyPostingData.SendPostData(newDealerid, lcTransid, lcNewVehicleId, strResult, lcLeadDisposition, lcNewStyleid, lcPingKey, "", lcIsNPL, lcFormatId)
                     ' The setting is compared as a number. "1" turns the entries on, a missing key
                     ' counts as 0, and non-numeric text throws and ends the round.
                     If ConfigurationManager.AppSettings.Item("WriteDebugLog") = 1 Then
@@ -348,11 +347,11 @@ Public Class PelveVel
                         ' sends the lead on even though SendPostData reported success.
                         If InStr(LCase(strResult), "error") <> 0 Or InStr(strResult, "failure") <> 0 Or InStr(strResult, "failureCount") <> 0 Then
                             AssignNewDealer(newDealerid, lcTransid, strResult)
-                        ElseIf ABTConfirmationNumber = "R" Then
-                            ' ABTConfirmationNumber is passed to SendPostData. "R" redirects like
+                        ElseIf lcLeadDisposition = "R" Then
+                            ' lcLeadDisposition is passed to SendPostData. "R" redirects like
                             ' a failure, and "U" is only logged, leaving the lead as it is.
                             AssignNewDealer(newDealerid, lcTransid, strResult)
-                        ElseIf ABTConfirmationNumber = "U" Then
+                        ElseIf lcLeadDisposition = "U" Then
                             EvLog.WriteEntry("SendPostData(): " & strResult, EventLogEntryType.Error)
                         Else
                             ' Single quotes are doubled to keep strResult inside the SQL literal.
@@ -386,7 +385,6 @@ Public Class PelveVel
         Finally
             m_Sql = Nothing
             ds = Nothing
-            objHttp = Nothing
         End Try
     End Sub
 
@@ -409,7 +407,7 @@ Public Class PelveVel
         redirectApplication = Trim(GetDealerAttribute(strDealeridIn, "redirectapplication"))
 
         Try
-            ' Any combination no branch matches leaves the lead unchanged, for example a target
+            ' Any combination no branch matches leaves the lead unchanged, for example a dealer
             ' whose redirectapplication is not leadposting.
             If toDealerId <> "" And toDealerId <> "redirectend" And redirectApplication = "leadposting" Then
                 UpdateTradeDistribution(strTransid, strDealeridIn, lcResult)
@@ -417,9 +415,9 @@ Public Class PelveVel
                 ' the last dealer, and the lead is closed there as NOT SOLD. Example: in a chain A
                 ' to B to C, with C marked redirectend, a refusal at A moves the lead to B; a
                 ' refusal at B assigns it to C as not sold.
-                Dim plinkdealer As String = GetDealerAttribute(toDealerId, "redirectleadto")
+                Dim toDealerRedirectTo As String = GetDealerAttribute(toDealerId, "redirectleadto")
 
-                If plinkdealer = "redirectend" Then
+                If toDealerRedirectTo = "redirectend" Then
                     lcSQLUpdate = "UPDATE trade WITH (UPDLOCK) SET dealercode='" & Replace(toDealerId, "'", "''") & "', posttries=0, kickout2=3, leadresponse='No coverage for this lead. This is a NOT SOLD lead' WHERE transid=" & strTransid
                     UpdateIdAsgn = m_Sql.ExecuteSql(lcSQLUpdate, Nothing, CommandType.Text, 120)
 
@@ -434,8 +432,8 @@ Public Class PelveVel
                     lcSQLUpdate = " UPDATE EtradeTransInfo WITH (UPDLOCK) SET dealercode='" & Replace(toDealerId, "'", "''") & "', posttries=0, leadstatus=1, leadresponse='', leaddisposition = NULL "
 
                     ' posttries=0 gives the next dealer a full set of tries starting next round.
-                    Dim redirectApplicationCurrent As String = GetDealerAttribute(toDealerId, "redirectapplication")
-                    If (redirectApplicationCurrent = "etradeinmessenger") Then
+                    Dim toDealerRedirectApplication As String = GetDealerAttribute(toDealerId, "redirectapplication")
+                    If (toDealerRedirectApplication = "etradeinmessenger") Then
                         ' When the next dealer is handled by etradeinmessenger, the sent flag and
                         ' date are cleared so that application sends the lead again.
                         lcSQLUpdate &= " , leadsent=0, leadsentdate='1900-01-01 00:00:00.000' "
@@ -473,7 +471,7 @@ Public Class PelveVel
                 UpdateIdAsgn = m_Sql.ExecuteSql(lcSQLUpdate, Nothing, CommandType.Text, 120)
                 Utility.sub_UpdateLeadCopyStatus(strTransid, strDealeridIn)
             ElseIf toDealerId = "Special Case" Then
-                ' This is a special case called from GetTransId() when an empty XML is returned or when it fails creating the XML, in order not to assign the lead to the same Dealer
+                ' This is a special case called from GetTransIds() when an empty XML is returned or when it fails creating the XML, in order not to assign the lead to the same Dealer
                 lcSQLUpdate = "UPDATE trade WITH (UPDLOCK) SET posttries = posttries + 1, leadresponse='" & Replace(lcResult, "'", "''") & "'  WHERE transid=" & strTransid
                 ' Reached only when redirectleadto holds the literal text "Special Case". The lead
                 ' keeps its dealer and gains one try.
@@ -502,7 +500,7 @@ Public Class PelveVel
                 lc_Max = dr("MaxOrder").ToString.Trim
             Next
             If lc_Max <> "" Then
-                GetMaxOrder = CInt(lc_Max.Trim) + 1
+                GetMaxOrder = CInt(lc_Max) + 1
             Else
                 GetMaxOrder = "1"
             End If
@@ -523,13 +521,11 @@ Public Class PelveVel
         Dim RecCount As Integer = 0
         Dim UpdateId As Integer
         Dim lcOrder As String = ""
-        Dim lcConnStr As String
         Dim lcToDealerid As String
         Dim lcBusinessChannel As String
         Dim lcSQL As String = "SELECT count(1) as Res FROM tradedistrib (NOLOCK) WHERE transid=" & lcTransid & " AND dealerid='" & Replace(lcDealerid, "'", "''") & "'"
 
         Try
-            lcConnStr = ConfigurationManager.AppSettings.Item("ConnStr")
             lcToDealerid = Trim(GetDealerAttribute(lcDealerid, "redirectleadto"))
             lcBusinessChannel = Trim(GetDealerAttribute(lcDealerid, "businesschannel"))
 
@@ -578,7 +574,7 @@ Public Class PelveVel
         End Try
     End Sub
 
-#Region "Leadposting Funtions"
+#Region "Leadposting Functions"
 
     ''' <summary>
     ''' Returns one column of the dealer row as text. NULL, an unknown dealer and a query error all
@@ -616,7 +612,6 @@ Public Class PelveVel
         Dim strConnStr As String = ""
         Dim m_Sql As New Library.Sql
         Dim WebRequest As WebClientRequest
-        Dim lcMyPostingData As New TradePosting
         Dim dspost As New DataSet
         Dim strPostData As String = ""
         Dim strPostURL As String = ""
@@ -647,7 +642,7 @@ Public Class PelveVel
                 Exit Function
             Else
                 strPostData = Replace(strPostData, "{#TABLEVEHICLEID#}", lcTablevehid)
-                strPostData = Replace(strPostData, "{#CZIP#}", strZip.ToString.Trim)
+                strPostData = Replace(strPostData, "{#CZIP#}", strZip.Trim)
                 WebRequest = New WebClientRequest
                 lcResult = WebRequest.fnc_HttpGet(strPostURL, strPostData, strTransID, strDealerID)
                 lcResult = Trim(lcResult)
@@ -812,8 +807,7 @@ Public Class PelveVel
         '                       str_SearchNode:     contains the specific node to search
 
         ' variable declarations
-        Dim str_Res As String = ""              ' returning result
-        getXMLValue = str_Res
+        getXMLValue = ""
 
         Dim int_Location0 As Integer            ' searched value location in str_XML
         Dim int_Location1 As Integer            ' location of the end bracket in str_XML
@@ -889,7 +883,7 @@ Public Class PelveVel
             getXMLValue = Trim(getXMLValue)
 
             ' remove last separator from return value
-            If Mid(getXMLValue, Len(getXMLValue) - 0, 1) = "~" Then
+            If Mid(getXMLValue, Len(getXMLValue), 1) = "~" Then
                 ' Drops the separator added after the last match. With an empty result, Mid starts
                 ' at position 0 and throws; the Catch still returns "".
                 getXMLValue = Mid(getXMLValue, 1, Len(getXMLValue) - 1)
@@ -925,7 +919,6 @@ Public Class PelveVel
         Dim lcIndex As Integer
         Dim lcSAID As String
         Dim lcResponse As String
-        Dim lcPostingType As String
 
         PingStoneAge = 0
         strConnStr = ConfigurationManager.AppSettings.Item("ConnStr").ToString
@@ -946,8 +939,6 @@ Public Class PelveVel
             If DS.Tables(0).Rows.Count = 0 Then
                 Exit Function
             End If
-
-            lcPostingType = "1"
 
             lcSource = Trim(DS.Tables(0).Rows(0).Item("source"))
             lcGWmessage = ""
@@ -1109,8 +1100,8 @@ Public Class PelveVel
             lcResult = Replace(lcResult, "'", "")
             lcResponse = LCase(getXMLValue(lcResult, "<status>"))
 
-            ' On coverage the <id> value becomes strMessage, which GetTransIds passes on as fr.
-            ' "no coverage" and every other status return 0.
+            ' On coverage the <id> value becomes strMessage, which GetTransIds passes on as
+            ' lcPingKey. "no coverage" and every other status return 0.
             If lcResponse = "coverage" Then
                 strMessage = getXMLValue(lcResult, "<id>")
                 PingBelteBex = 1
@@ -1548,7 +1539,6 @@ Public Class PelveVel
         Dim strConnStr As String
         Dim m_Sql As New Library.Sql
         Dim dspost As New DataSet
-        Dim lcMyPostingData As New TradePosting
         Dim strPostData As String
         Dim strPostURL As String
         Dim strGWmessage As String
@@ -1618,15 +1608,13 @@ Public Class PelveVel
                 lcResult = XmlCodeVal
                 strMessage = XmlCodeVal
                 Exit Function
-            ElseIf UCase(XmlCodeVal) = "TIER 1" Or UCase(XmlCodeVal) = "TIER 2" Or UCase(XmlCodeVal) = "TIER 3" Then
+            ElseIf XmlCodeVal = "TIER 1" Or XmlCodeVal = "TIER 2" Or XmlCodeVal = "TIER 3" Then
                 ' The tier dealer id is "1199", then the tier digit, then the last two characters
                 ' of the current id. Example: "1119007" with TIER 2 becomes "11992" & "07" =
                 ' "1199207".
-                strDealeridNew = ""
-
-                If UCase(XmlCodeVal) = "TIER 1" Then
+                If XmlCodeVal = "TIER 1" Then
                     strDealeridNew = "11991" & Right(strDealerID, 2)
-                ElseIf UCase(XmlCodeVal) = "TIER 2" Then
+                ElseIf XmlCodeVal = "TIER 2" Then
                     strDealeridNew = "11992" & Right(strDealerID, 2)
                 Else
                     strDealeridNew = "11993" & Right(strDealerID, 2)
@@ -1654,16 +1642,16 @@ Public Class PelveVel
                 strMessage = lcNumber
                 strDealerID = strDealeridNew
                 Exit Function
-            ElseIf UCase(XmlCodeVal) = "NO COVERAGE" Then
+            ElseIf XmlCodeVal = "NO COVERAGE" Then
                 lcResult = "No dealer available"
                 strMessage = "No dealer available"
                 Exit Function
-            ElseIf UCase(lcStatus) = "REJECTED" And strMessage <> "" Then
+            ElseIf lcStatus = "REJECTED" And strMessage <> "" Then
                 ' A rejection that carries a message returns 0 with that message as the result.
                 ' The caller then stores it through AssignNewDealer.
                 lcResult = strMessage
                 Exit Function
-            ElseIf UCase(lcStatus) = "REJECTED" Then
+            ElseIf lcStatus = "REJECTED" Then
                 lcResult = "REJECTED"
                 strMessage = "REJECTED"
             End If
@@ -1677,7 +1665,6 @@ Public Class PelveVel
         Dim strConnStr As String
         Dim m_Sql As New Library.Sql
         Dim dspost As New DataSet
-        Dim lcMyPostingData As New TradePosting
         Dim strPostData As String
         Dim strPostURL As String
         Dim strGWmessage As String
@@ -1740,7 +1727,7 @@ Public Class PelveVel
             strPostData = Replace(strPostData, "{#NEWMAKE#}", lcNewMakeid)
             strPostData = Replace(strPostData, "{#NEWMODEL#}", lcNewModelid)
             strPostData = Replace(strPostData, "{#STYLE#}", lcNewStyleid)
-            strPostData = Replace(strPostData, "{#ZIP#}", strZip.ToString.Trim)
+            strPostData = Replace(strPostData, "{#ZIP#}", strZip.Trim)
             strPostData = Replace(strPostData, "&amp;", "&")
 
             Dim mywebclient As New WebClientRequest
@@ -1758,7 +1745,7 @@ Public Class PelveVel
                 If strGWmessage = "" Then
                     ' On coverage, the upper-cased ping_id becomes strMessage and lcDXStyleCode
                     ' gets the style id.
-                    If lcResponse.ToUpper = "COVERAGE" Then
+                    If lcResponse = "COVERAGE" Then
                         PingDX = 1
                         lcDXStyleCode = lcNewStyleid
 
