@@ -3,7 +3,6 @@ Imports System.Text
 Imports System.Net
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Net.Security
-Imports Library
 
 ''' <summary>
 ''' Builds a lead payload for a dealer, posts it and records the partner's disposition. Dealer codes
@@ -19,14 +18,14 @@ Public Class TradePosting
         Dim myLeadManager As New LeadManager.LeadManager
         Dim strADFXml As String = ""
         Try
-            Dim WriteDebugLog As New System.Diagnostics.EventLog()
-            WriteDebugLog.Log = "LeadPosting"
-            WriteDebugLog.Source = "LeadPosting"
+            Dim debugLog As New System.Diagnostics.EventLog()
+            debugLog.Log = "LeadPosting"
+            debugLog.Source = "LeadPosting"
 
             ' The setting is text compared late-bound with 1. Only a value that converts to 1
             ' writes the entries.
             If System.Configuration.ConfigurationManager.AppSettings("WriteDebugLog") = 1 Then
-                WriteDebugLog.WriteEntry("fnc_GetADFLeadNew() Enter", System.Diagnostics.EventLogEntryType.SuccessAudit)
+                debugLog.WriteEntry("fnc_GetADFLeadNew() Enter", System.Diagnostics.EventLogEntryType.SuccessAudit)
             End If
 
             strADFXml = myLeadManager.GetADFLead(pcTransId, NPL, formatID, 1)
@@ -38,7 +37,7 @@ Public Class TradePosting
             End If
 
             If System.Configuration.ConfigurationManager.AppSettings("WriteDebugLog") = 1 Then
-                WriteDebugLog.WriteEntry("fnc_GetADFLeadNew() Exit", System.Diagnostics.EventLogEntryType.SuccessAudit)
+                debugLog.WriteEntry("fnc_GetADFLeadNew() Exit", System.Diagnostics.EventLogEntryType.SuccessAudit)
             End If
         Catch ex As Exception
             Return ""
@@ -160,9 +159,7 @@ Public Class TradePosting
             Dim xmlRep As New Library.XML
             If strDealer.StartsWith("1225") Then
 
-                Dim strADF As String = fnc_GetTradeInInformation(pcTransId)
-
-                myADFObject.prospect.customer.comments = strADF
+                myADFObject.prospect.customer.comments = fnc_GetTradeInInformation(pcTransId)
 
                 Dim locationid As String = ""
                 Try
@@ -194,8 +191,7 @@ Public Class TradePosting
                 objXmlSerial.Serialize(sw, myADFObject)
                 Dim str As String = CleanADF(sw.ToString)
                 Dim xmlDoc As XmlDocument = xmlRep.LoadXML(str)
-                Dim strADFxml As String = xmlDoc.InnerXml.ToString()
-                Return strADFxml
+                Return xmlDoc.InnerXml
 
             ElseIf (strDealer.StartsWith("970") Or strDealer.StartsWith("975")) Then
                 strVisitorId = Utility.fnc_GetVisitorID(pcTransId)
@@ -224,13 +220,12 @@ Public Class TradePosting
                 xmlRep.AddNode("method", "lease", xmlDoc, "finance", "", "", "")
                 xmlRep.AddNode("timeframe", "", xmlDoc, "customer", "", "", "")
                 xmlRep.AddNode("description", "One Week", xmlDoc, "timeframe", "", "", "")
-                Dim strADFxml As String = xmlDoc.InnerXml.ToString()
-                Return strADFxml
+                Return xmlDoc.InnerXml
 
             ElseIf Left(strDealer, 4) = "3045" Or strDealer.StartsWith("921") Then
                 Dim myRow1 As DataRow
-                Dim myName As String
-                Dim myTradeName As String
+                Dim myNewVehicleId As String
+                Dim myOrigDealerCode As String
                 ' 921 dealers get one fixed source label and 3045 dealers the other, on both
                 ' vehicles and on the price.
                 Dim strFormatSource As String = IIf(strDealer.StartsWith("921"), "SMART", "GM")
@@ -240,7 +235,7 @@ Public Class TradePosting
                 myADFObject.prospect.vehicle1.id.source = strFormatSource
                 myADFObject.prospect.vehicle1.id.sequence = "1"
                 myADFObject.prospect.vehicle1.price.source = strFormatSource
-                myTradeName = Trim(Utility.GetTradeAttribute(pcTransId, "origdealercode"))
+                myOrigDealerCode = Trim(Utility.GetTradeAttribute(pcTransId, "origdealercode"))
 
                 ' Retrieve the New Vehicle ID
                 Try
@@ -254,8 +249,8 @@ Public Class TradePosting
                     If (myTradeDS.Tables(0).Rows.Count = 0) Then Exit Try
 
                     For Each myRow1 In myTradeDS.Tables(0).Rows
-                        myName = IIf(IsDBNull(myRow1("newvehicleid")), "", myRow1("newvehicleid"))
-                        myTradeName = Trim(Utility.GetTradeAttribute(pcTransId, "origdealercode"))
+                        myNewVehicleId = IIf(IsDBNull(myRow1("newvehicleid")), "", myRow1("newvehicleid"))
+                        myOrigDealerCode = Trim(Utility.GetTradeAttribute(pcTransId, "origdealercode"))
                     Next myRow1
 
                     myDS1 = myLib.ReturnDataset("stp_ldpt_GetPVCInfo " & SqlId(pcTransId), 120)
@@ -270,9 +265,7 @@ Public Class TradePosting
                     myADFObject.prospect.vehicle.model = ""
                 End Try
 
-                Dim strADF As String = fnc_GetTradeInInformation(pcTransId)
-
-                myADFObject.prospect.customer.comments = strADF
+                myADFObject.prospect.customer.comments = fnc_GetTradeInInformation(pcTransId)
 
                 objXmlSerial.Serialize(sw, myADFObject)
                 Dim str As String = CleanADF(sw.ToString)
@@ -313,8 +306,7 @@ Public Class TradePosting
                 ' The ampersand is sent as "%26amp;", which URL-decodes to "&amp;". For example,
                 ' id1 7 and id2 9 give "id1=7%26amp;id2=9".
                 xmlRep.InsertAfter("provider", "service", "banner", "id1=" & id1 + "%26amp;id2=" & id2, xmlDoc)
-                Dim strADFxml As String = xmlDoc.InnerXml.ToString()
-                Return strADFxml
+                Return xmlDoc.InnerXml
 
             ElseIf Mid(strDealer, 1, 4) = "3035" Or Mid(strDealer, 1, 3) = "907" Then
                 If Mid(strDealer, 1, 4) = "3035" Then
@@ -346,8 +338,7 @@ Public Class TradePosting
                 Dim xmlDoc As XmlDocument = xmlRep.LoadXML(str)
                 ' The transaction id is added as prospect id sequence 2.
                 xmlRep.InsertBefore("prospect", "requestdate", "id", pcTransId, xmlDoc, "sequence", "2", "source", "Miveren")
-                Dim strADFxml As String = xmlDoc.InnerXml.ToString()
-                Return strADFxml
+                Return xmlDoc.InnerXml
 
             ElseIf strDealer.StartsWith("942") Then
 
@@ -363,13 +354,13 @@ Public Class TradePosting
 
             End If
 
-            Dim leademail As String = ""
+            Dim crmMessage As String = ""
             Dim toEmail As String = ""
 
             ' A dealer whose notification address matches a CRM domain gets that address as vendor
             ' contact and the plain ADF. The brand, follow-up and source steps below are skipped,
-            ' and leademail only receives GetCRM's message.
-            If GetCRM(strDealer, GetDealerAttribute(strDealer, "emailleadtonotification"), toEmail, leademail) Then
+            ' and crmMessage only receives GetCRM's message.
+            If GetCRM(strDealer, GetDealerAttribute(strDealer, "emailleadtonotification"), toEmail, crmMessage) Then
 
                 myADFObject.prospect.vendor.contact.email = toEmail
 
@@ -384,8 +375,6 @@ Public Class TradePosting
             'Logic to change the vendor/vendorbrand info based on the inbound Source string.
             Dim strVendorBrand As String = ""
             Dim ProspectSource As String = ""
-
-            Dim leadSourceParameters As String = ""
 
             Dim strPrimaryProspectSource_SourceXML As String = ""
 
@@ -402,9 +391,8 @@ Public Class TradePosting
                     strSecondaryProspectSource = myDS.Tables(0).Rows(0)("secondary_prospect_source")
                 End If
             End If
-            leadSourceParameters = "stp_LDPT_GetADFvalues '" & SqlText(strDealer) & "'"
 
-            myDS = myLib.ReturnDataset(leadSourceParameters, 120)
+            myDS = myLib.ReturnDataset("stp_LDPT_GetADFvalues '" & SqlText(strDealer) & "'", 120)
             Dim serviceType As String = ""
 
             If myDS.Tables(0).Rows.Count > 0 Then
@@ -478,7 +466,7 @@ Public Class TradePosting
 
                 ' Adding Customer follow up based on the "contactme" field in the ADF
 
-                Dim followup As Boolean = 0
+                Dim followup As Boolean = False
                 Try
                     ' A missing or null contactme makes this throw. The lead still goes out,
                     ' without the followup attribute.
@@ -508,8 +496,7 @@ Public Class TradePosting
                         xmlRep.InsertBefore("prospect", "requestdate", "id", pcTransId, xmlDoc, "sequence", "2", "source", strPrimaryProspectSource)
                     End If
                 End If
-                Dim strADFxml As String = xmlDoc.InnerXml.ToString()
-                Return strADFxml
+                Return xmlDoc.InnerXml
 
             Else
                 Return ADFxml
@@ -531,10 +518,10 @@ Public Class TradePosting
     ''' empty string.
     ''' </summary>
     Private Function GetStarLead(ByVal pcTransId As String) As String
-        Dim myADF As New StarLead.SalesLead
-        Dim StarLead As StarLead.ProcessSalesLead
+        Dim salesLeadService As New StarLead.SalesLead
+        Dim salesLead As StarLead.ProcessSalesLead
         Try
-            StarLead = myADF.GetSalesLead(pcTransId)
+            salesLead = salesLeadService.GetSalesLead(pcTransId)
 
             Dim objXmlSerial As System.Xml.Serialization.XmlSerializer
             Dim sw As System.IO.StringWriter
@@ -544,8 +531,8 @@ Public Class TradePosting
             ' The suffix is the first 6 characters of the OLE Automation date with the period
             ' removed, e.g. 45123.75 becomes "451237". While the day count has five digits only
             ' one fraction digit survives, so the suffix changes about every 2.4 hours.
-            StarLead.DataArea.SalesLead.Header.DocumentId = StarLead.DataArea.SalesLead.Header.DocumentId & Left(Replace(Now.ToOADate, ".", ""), 6)
-            objXmlSerial.Serialize(sw, StarLead)
+            salesLead.DataArea.SalesLead.Header.DocumentId = salesLead.DataArea.SalesLead.Header.DocumentId & Left(Replace(Now.ToOADate, ".", ""), 6)
+            objXmlSerial.Serialize(sw, salesLead)
 
             Return sw.ToString()
         Catch ex As Exception
@@ -604,7 +591,7 @@ Public Class TradePosting
         Dim myRow1 As DataRow
         Dim lcPostData As String = ""
         Dim lcPostURL As String
-        Dim strTradeYearId As String = ""
+        Dim strTradeMakeId As String = ""
         Dim lcHyperion As String = ""
         Dim lcPostType As String = ""
         Dim lcComment As String = ""
@@ -637,12 +624,12 @@ Public Class TradePosting
 
             ' This check must stay ahead of the plain ADF one, because any template holding ADF1
             ' also contains "ADF".
-            Dim WriteDebugLog As New System.Diagnostics.EventLog()
-            WriteDebugLog.Log = "LeadPosting"
-            WriteDebugLog.Source = "LeadPosting"
+            Dim debugLog As New System.Diagnostics.EventLog()
+            debugLog.Log = "LeadPosting"
+            debugLog.Source = "LeadPosting"
 
             If System.Configuration.ConfigurationManager.AppSettings("WriteDebugLog") = 1 Then
-                WriteDebugLog.WriteEntry("ADF1 Enter", System.Diagnostics.EventLogEntryType.SuccessAudit)
+                debugLog.WriteEntry("ADF1 Enter", System.Diagnostics.EventLogEntryType.SuccessAudit)
             End If
 
             Dim ADFXml As String = ""
@@ -656,7 +643,7 @@ Public Class TradePosting
 
             GetPostData = ADFXml
             If System.Configuration.ConfigurationManager.AppSettings("WriteDebugLog") = 1 Then
-                WriteDebugLog.WriteEntry("ADF1 Exit", System.Diagnostics.EventLogEntryType.SuccessAudit)
+                debugLog.WriteEntry("ADF1 Exit", System.Diagnostics.EventLogEntryType.SuccessAudit)
             End If
 
         ElseIf (lcPostData.IndexOf("ADF") >= 0) Then
@@ -671,14 +658,14 @@ Public Class TradePosting
         ElseIf lcPostData.IndexOf("STARLEAD") > 0 Then
             ' The token is matched inside its braces, so it never sits at index 0 and a > 0 test
             ' is enough.
-            Dim StarLead As String = ""
+            Dim strStarLead As String = ""
             lcPostData = Replace(lcPostData, "{#STARLEAD#}", GetStarLead(pcTransId))
 
             If Trim(lcPostData) <> "" Then
-                StarLead = lcPostData
+                strStarLead = lcPostData
             End If
 
-            Return StarLead
+            Return strStarLead
         Else
             Try
 
@@ -691,7 +678,7 @@ Public Class TradePosting
 
                     ' kickout2 = 2 marks the price range as dealer-provided, and the comments then
                     ' say so instead of printing figures.
-                    lcPriceRange = IIf(myRow1("kickout2") = 2, True, False)
+                    lcPriceRange = myRow1("kickout2") = 2
 
                     lcPostData = Replace(lcPostData, "{#FNAME#}", Trim(myRow1("name").ToString))
                     lcPostData = Replace(lcPostData, "{#LNAME#}", Trim(myRow1("lastname").ToString))
@@ -736,7 +723,7 @@ Public Class TradePosting
                     lcPostData = Replace(lcPostData, "{#NEWCOLOR#}", IIf(myRow1("newcolor").ToString.Trim = "", "UNDECIDED", myRow1("newcolor").ToString.Trim))
                     lcPostData = Replace(lcPostData, "{#TRADEYEAR#}", Trim(myRow1("year").ToString))
                     lcPostData = Replace(lcPostData, "{#TRADEMAKE#}", Trim(myRow1("make").ToString))
-                    lcPostData = Replace(lcPostData, "{#TRADEMAKEID#}", strTradeYearId)
+                    lcPostData = Replace(lcPostData, "{#TRADEMAKEID#}", strTradeMakeId)
                     lcPostData = Replace(lcPostData, "{#TRADEMODEL#}", Trim(myRow1("model").ToString))
                     lcPostData = Replace(lcPostData, "{#TRADESTYLE#}", Trim(myRow1("style").ToString))
                     lcPostData = Replace(lcPostData, "{#TRADEMILES#}", Trim(myRow1("miles").ToString))
@@ -855,29 +842,15 @@ skipComments:
     ''' </summary>
     Public Function SendPostData(ByVal pcDealer As String, ByVal pcTransid As String, ByVal strNewVehicleId As String, ByRef pcResult As String, ByRef LeadDisposition As String, Optional ByVal Data As String = "", Optional ByVal KEY As String = "", Optional ByRef URL As String = "", Optional ByVal NPL As Boolean = False, Optional ByVal formatID As Int32 = 0) As Boolean
 
-        Dim strEncoded As String = ""
-        Dim strPostData As String = ""
         Dim pcPostURL As String = ""
         Dim strWSPostURL As String = ""
-        Dim strTableVehicleId As String
-        Dim strEncodedContent As String
         Dim strAdfData As String = ""
-        Dim strNamespace As String = ""
         Dim lcResult As String = ""
         Dim webClientRequest As New WebClientRequest
-        Dim strStatus As String = ""
         Dim strStatusDescription As String = ""
         Dim blnSendPostData As Boolean = False
 
-        Dim extractStr As String
-        Dim myOld As String
-        Dim myNew As String
-
         Try
-            blnSendPostData = False
-            strPostData = Data
-            strTableVehicleId = KEY
-
             Dim EventLog As New System.Diagnostics.EventLog()
             EventLog.Log = "LeadPosting"
             EventLog.Source = "LeadPosting"
@@ -902,25 +875,21 @@ skipComments:
                 GoTo sendPost2End
             End If
 
-            Const sMsxmlProgid As String = "MSXML2.ServerXmlHTTP"
-            Dim sPostUrl As String = ""
-            Dim sPostContent As String = ""
             Dim strContentType As String = ""
-            Dim dealerId As String = ""
+            Dim dealerPrefix As String = ""
 
-            dealerId = ""
-            ' dealerId is the first 3 characters of a 6-character code and the first 4 of a longer
-            ' one, e.g. "9091234" gives "9091". Shorter codes leave it empty.
-            If Len(pcDealer) = 6 Then dealerId = Left(pcDealer, 3)
-            If Len(pcDealer) >= 7 Then dealerId = Left(pcDealer, 4)
+            ' dealerPrefix is the first 3 characters of a 6-character code and the first 4 of a
+            ' longer one, e.g. "9091234" gives "9091". Shorter codes leave it empty.
+            If Len(pcDealer) = 6 Then dealerPrefix = Left(pcDealer, 3)
+            If Len(pcDealer) >= 7 Then dealerPrefix = Left(pcDealer, 4)
 
-            ' The setting is searched as plain text with InStr. A dealerId found inside any longer
-            ' entry also matches, and an empty dealerId matches any non-empty setting.
+            ' The setting is searched as plain text with InStr. A dealerPrefix found inside any
+            ' longer entry also matches, and an empty dealerPrefix matches any non-empty setting.
             If (pcDealer.StartsWith("1113") Or pcDealer.StartsWith("902") Or pcDealer.StartsWith("3035") Or _
                pcDealer.StartsWith("907") Or pcDealer.StartsWith("909") Or pcDealer.StartsWith("1103") Or _
                pcDealer.StartsWith("942") Or pcDealer.StartsWith("985") Or pcDealer.StartsWith("904") Or _
                 pcDealer.StartsWith("931") Or pcDealer.StartsWith("905") Or pcDealer.StartsWith("915") Or _
-               InStr(System.Configuration.ConfigurationManager.AppSettings("FordDealers"), dealerId) > 0) Then
+               InStr(System.Configuration.ConfigurationManager.AppSettings("FordDealers"), dealerPrefix) > 0) Then
 
                 strContentType = "text/xml"
 
@@ -935,7 +904,7 @@ skipComments:
 
             URL = pcPostURL
 
-            If InStr(System.Configuration.ConfigurationManager.AppSettings("CertificatePolicyDealers"), dealerId) > 0 Then
+            If InStr(System.Configuration.ConfigurationManager.AppSettings("CertificatePolicyDealers"), dealerPrefix) > 0 Then
                 ' The callback is stored on ServicePointManager for the whole process. Once any
                 ' listed dealer posts, it stays in force for every later HTTPS request from this
                 ' process.
@@ -958,16 +927,14 @@ skipComments:
                 lcResult = webClientRequest.FormPost(URL, strAdfData, "", strContentType, pcTransid, pcDealer, "Post", False)
             ElseIf pcDealer.StartsWith("942") Then
                 Dim myParams As New System.Collections.Specialized.NameValueCollection
-                Dim leadId As String = 0
-                leadId = fnc_ReadPartnerParam(pcTransid)
+                Dim leadId As String = fnc_ReadPartnerParam(pcTransid)
                 myParams.Add("leadid", leadId)
                 myParams.Add("adfdata", strAdfData)
                 lcResult = webClientRequest.FormPostWithParameters(URL, myParams, pcTransid, pcDealer, strAdfData)
 
             ElseIf pcDealer.StartsWith("917") Then
                 Dim myParams As New System.Collections.Specialized.NameValueCollection
-                Dim leadId As String = 0
-                leadId = fnc_ReadPartnerParam(pcTransid)
+                Dim leadId As String = fnc_ReadPartnerParam(pcTransid)
                 myParams.Add("affiliateid", System.Configuration.ConfigurationManager.AppSettings("NewCarsAffiliateID"))
                 myParams.Add("xml", strAdfData)
                 lcResult = webClientRequest.FormPostWithParameters(URL, myParams, pcTransid, pcDealer, strAdfData)
@@ -982,7 +949,7 @@ skipComments:
                      Or pcDealer.StartsWith("931") Or pcDealer.StartsWith("905") Or pcDealer.StartsWith("915") _
                       Or pcDealer.StartsWith("921") _
                     Or pcDealer.StartsWith("311") Or _
-                    InStr(System.Configuration.ConfigurationManager.AppSettings("FordDealers"), dealerId) > 0) Then
+                    InStr(System.Configuration.ConfigurationManager.AppSettings("FordDealers"), dealerPrefix) > 0) Then
                 '1103001, 1103002, 904,970,975, 931,905,915,311 + Ford posting
                 lcResult = webClientRequest.WebRequestPost_NoEncode(URL, strAdfData, pcDealer, pcTransid, "Post", 50000)
             ElseIf (pcDealer.StartsWith("952") Or pcDealer.StartsWith("9542")) Then
@@ -1002,7 +969,7 @@ skipComments:
             ElseIf pcDealer.StartsWith("3072") Then
                 lcResult = webClientRequest.DTX_Post(pcTransid, pcDealer, URL, strAdfData)
             ElseIf pcDealer.StartsWith("1148") Then
-                lcResult = webclientrequest.Hyundai_Post(pcTransid, pcDealer, strAdfData)
+                lcResult = webClientRequest.Hyundai_Post(pcTransid, pcDealer, strAdfData)
             ElseIf pcDealer.StartsWith("1142") Or pcDealer.StartsWith("1143") Or pcDealer.StartsWith("3080") Then 'Kia,ABT
                 lcResult = webClientRequest.FormPost(URL, strAdfData, "", strContentType, pcTransid, pcDealer, "Post", False)
             ElseIf pcDealer.StartsWith("1199") Then 'fnc_HttpGet
@@ -1082,16 +1049,14 @@ sendPost2End:
         Dim extractStr As String
         Dim myLoc As Integer
         Dim myOld As Integer
-        Dim myNew As String
-        Dim myADF As String
         Dim strADFXML As String = pstrADF
 
 
         '<?xml version="1.0" encoding="utf-16"?>
 
         strADFXML = Replace(strADFXML, "<?xml", "<?adf", 1)
-        ' The rename above must run first. With a count of 1 it would otherwise hit this new
-        ' declaration instead of the serializer's.
+        ' The rename above must run before the new declaration is prepended, or it would rename
+        ' that one too.
         strADFXML = "<?xml version=" & Chr(34) & "1.0" & Chr(34) & "?>" & vbCrLf & strADFXML
 
 
@@ -1110,15 +1075,15 @@ sendPost2End:
 
         ' 32 is the 13 characters of "<requestdate>" plus the 19 of a yyyy-MM-ddTHH:mm:ss value.
         ' myOld thus points at what follows the seconds, e.g. the ".1234567" before "-05:00".
-        myOld = InStr(1, strADFXML, "<requestdate>", 1) + 32
+        myOld = InStr(1, strADFXML, "<requestdate>", CompareMethod.Text) + 32
         Try
             ' When "-04:00" is absent, InStr gives 0, the length goes negative, Mid throws and
             ' "-05:00" is tried next. No other offset is recognised.
-            myLoc = InStr(1, strADFXML, "-04:00", 1)
+            myLoc = InStr(1, strADFXML, "-04:00", CompareMethod.Text)
             extractStr = Mid(strADFXML, myOld, (myLoc - myOld))
         Catch ex2 As Exception
             Try
-                myLoc = InStr(1, strADFXML, "-05:00", 1)
+                myLoc = InStr(1, strADFXML, "-05:00", CompareMethod.Text)
                 extractStr = Mid(strADFXML, myOld, (myLoc - myOld))
             Catch ex3 As Exception
 
@@ -1143,7 +1108,6 @@ sendPost2End:
         Dim myDS As DataSet
         Dim myRow As DataRow
         Dim lcEquip As String
-        Dim lcTemp As String
         Dim myLib As New Library.Sql
         Dim lcSQL As String
         myDS = New DataSet
@@ -1239,7 +1203,6 @@ sendPost2End:
         Dim i_offset As Integer = 1
         Dim s_start As String
         Dim s_end As String
-        Dim lcWork As String
 
 
         Try
@@ -1291,10 +1254,9 @@ sendPost2End:
     Public Function ChangePostDataStr(ByVal strTransId As String, ByVal pcDealer As String, ByRef PostData As String, ByVal strNewVehId As String) As String
 
         Dim myDS As New DataSet
-        Dim myDS1 As New DataSet
-        Dim strVehState As String = ""
+        Dim strErrMsg As String = ""
         Dim myRow As DataRow
-        Dim lcAdditApp As String
+        Dim lcVehicleSourceId As String
         Dim lcPostData As String = ""
         Dim myLib As New Library.Sql
 
@@ -1303,23 +1265,21 @@ sendPost2End:
         If Mid(pcDealer, 1, 3) = "381" _
             Or Mid(pcDealer, 1, 4) = "1121" Or Mid(pcDealer, 1, 4) = "1126" Or Mid(pcDealer, 1, 4) = "1125" _
             Or Mid(pcDealer, 1, 4) = "1142" Then
-            strVehState = ""
-            lcAdditApp = Utility.str_VehicleSource_Id(strTransId, strNewVehId, strVehState, "ABTID")
-            If strVehState <> "" Then
-                strVehState = "LeadPosting Internal error: " & strVehState
+            lcVehicleSourceId = Utility.str_VehicleSource_Id(strTransId, strNewVehId, strErrMsg, "ABTID")
+            If strErrMsg <> "" Then
+                strErrMsg = "LeadPosting Internal error: " & strErrMsg
                 GoTo ChangePostDataExit
             End If
 
             myDS = myLib.ReturnDataset(" stp_ldpt_GetABTVehicleData " & SqlId(strTransId), 120)
 
         ElseIf Mid(pcDealer, 1, 4) = "1119" Or Mid(pcDealer, 1, 4) = "1199" Then
-            strVehState = ""
-            lcAdditApp = Utility.str_VehicleSource_Id(strTransId, strNewVehId, strVehState, "PWID")
-            If strVehState <> "" Then
-                strVehState = "LeadPosting Internal error: " & strVehState
+            lcVehicleSourceId = Utility.str_VehicleSource_Id(strTransId, strNewVehId, strErrMsg, "PWID")
+            If strErrMsg <> "" Then
+                strErrMsg = "LeadPosting Internal error: " & strErrMsg
                 GoTo ChangePostDataExit
             End If
-            myDS = myLib.ReturnDataset("SELECT year,make, model,style FROM PWLeadPost (NOLOCK) WHERE PWid='" & SqlText(lcAdditApp) & "'", 120)
+            myDS = myLib.ReturnDataset("SELECT year,make, model,style FROM PWLeadPost (NOLOCK) WHERE PWid='" & SqlText(lcVehicleSourceId) & "'", 120)
         End If
 
         If myDS.Tables(0).Rows.Count > 0 Then
@@ -1358,8 +1318,6 @@ ChangePostDataExit:
 
         Dim myDS As New DataSet
         Dim myRow As DataRow
-        Dim lcAdditApp As String = ""
-        Dim strVehState As String
         Dim strSQL As String = ""
         Dim myLib As New Library.Sql
 
@@ -1411,16 +1369,16 @@ ChangePostDataExit:
 
         Dim myLib As New Library.Sql
         Dim myDS As New DataSet
-        Dim strDealer As String = ""
+        Dim strValue As String = ""
         Dim myRow As DataRow
         Try
             myDS = myLib.ReturnDataset("SELECT [" & Replace(pcField, "]", "]]") & "] FROM dealers (NOLOCK) WHERE dealerid='" & SqlText(lcDealer) & "'", 120)
 
             For Each myRow In myDS.Tables(0).Rows
-                strDealer = myRow(pcField).ToString.Trim
+                strValue = myRow(pcField).ToString.Trim
             Next myRow
 
-            Return strDealer
+            Return strValue
         Catch ex As Exception
             Return ""
         End Try
@@ -1436,7 +1394,6 @@ ChangePostDataExit:
         Dim myLib As New Library.Sql
         Dim myDS_Tradeinformation As DataSet
         Dim myRow As DataRow
-        Const apos As String = "'"
         Dim strSql As String = ""
         Dim trade_year As String = ""
         Dim trade_make As String = ""
@@ -1449,7 +1406,6 @@ ChangePostDataExit:
         Dim str_TradeInformation As String = ""
         Dim str_Equipment As String = ""
         Dim str_CondRep As String = ""
-        Dim strADF As String = ""
 
         strSql = "stp_ldpt_GetTradeInfo " + SqlId(str_Transid)
         myDS_Tradeinformation = New DataSet
@@ -1532,15 +1488,14 @@ ChangePostDataExit:
         Dim dsValue As String = ""
         Dim area As String = ""
         Dim part As String = ""
-        Dim firstarea As String = ""
+        Dim lastArea As String = ""
 
         For Each myRow In myDS.Tables(0).Rows
             area = Trim(myRow("Area").ToString)
 
-            ' firstarea starts empty, so the first non-empty area is always written.
-            If area <> firstarea Then
-                firstarea = area
-                area = Trim(myRow("Area").ToString)
+            ' lastArea starts empty, so the first non-empty area is always written.
+            If area <> lastArea Then
+                lastArea = area
                 dsValue = dsValue & area & " "
 
             End If
@@ -1688,7 +1643,6 @@ ChangePostDataExit:
         sw = New System.IO.StringWriter
 
         Try
-            myADFObject = New Miveren_BeltebexADF.adf
             myADFObject = myADF.GetADF(CInt(strTransid))
             objXmlSerial.Serialize(sw, myADFObject)
             Dim str As String = CleanADF(sw.ToString)
@@ -1704,12 +1658,11 @@ ChangePostDataExit:
                 strDate = Format(CDate(myDS.Tables(0).Rows(0)("selecteddate").ToString()), "dddd, MMM d, yyyy  hh:mm tt")
 
                 Dim objXMlDoc As XmlDocument
-                Dim myXml As New Library.XML
                 objXMlDoc = Library.XML.LoadXML(str)
                 Library.XML.AddNode("appointment", "", objXMlDoc, "prospect", "", "", "")
                 Library.XML.AddAttribute("appointment", "type", "testdrive", objXMlDoc)
                 Library.XML.AddNode("requestdate", strDate, objXMlDoc, "appointment", "", "", "")
-                str = objXMlDoc.InnerXml.ToString()
+                str = objXMlDoc.InnerXml
             End If
 
             Return str
@@ -1734,7 +1687,6 @@ ChangePostDataExit:
 
         Dim strError As String = ""
         Dim lcStatus As String = ""
-        Dim lcscript As String = ""
         Dim vcDoc As XmlDocument = New XmlDocument
         Try
             fnc_ParseResponse = False
@@ -1871,9 +1823,9 @@ ChangePostDataExit:
                             vcDoc.LoadXml(lcResult)
                             Dim leaderror As XmlNode = vcDoc.SelectSingleNode("//rejected")
                             If leaderror Is Nothing Then
-                                Dim newnodeldist As XmlNodeList = vcDoc.SelectNodes("//id")
+                                Dim idNodes As XmlNodeList = vcDoc.SelectNodes("//id")
 
-                                For Each newnode As XmlNode In newnodeldist
+                                For Each newnode As XmlNode In idNodes
                                     If newnode.Attributes("sequence")?.Value = 2 Then
                                         pcResult = newnode.InnerXml
                                     End If
@@ -2134,7 +2086,6 @@ ChangePostDataExit:
                     lcResult = Trim(Replace(lcResult, vbCrLf, ""))
                     lcResult = Trim(Replace(lcResult, vbFormFeed, ""))
                     lcResult = Trim(Replace(lcResult, vbLf, ""))
-                    lcResult = Trim(Replace(lcResult, vbCrLf, ""))
                     lcResult = Trim(Replace(lcResult, vbTab, ""))
                     lcResult = Trim(Replace(lcResult, vbVerticalTab, ""))
                     lcResult = Replace(lcResult, "'", "`")
