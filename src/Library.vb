@@ -267,7 +267,7 @@ Public Class Library
 
             Dim oSqlConnection As New SqlConnection()
             Dim oSqlCommand As New SqlCommand
-            Dim lRecsAffected As Object
+            Dim oReturnValue As Object
             Dim bOK As Boolean
             Dim lParam As Integer
             Dim oSqlParameter As SqlParameter
@@ -301,8 +301,8 @@ Public Class Library
                     oSqlCommand.Parameters.Add(oSqlParameter)
                     oSqlParameter = Nothing
                     oSqlCommand.ExecuteReader().Close()
-                    lRecsAffected = oSqlCommand.Parameters("rC").Value
-                    Return lRecsAffected
+                    oReturnValue = oSqlCommand.Parameters("rC").Value
+                    Return oReturnValue
                 Catch oEX As SqlException
                     SetError(oEX.Message)
                     Return -1
@@ -354,7 +354,7 @@ Public Class Library
             Try
                 lRow = -1
                 pSeparator = pSeparator.Trim
-                If pSeparator.ToString.Length = 0 Then
+                If pSeparator.Length = 0 Then
                     pArray = Nothing
                     Throw New Exception("Invalid separator")
                 End If
@@ -672,7 +672,6 @@ Public Class Library
                     oSqlCommand.CommandText = pStoredProcedure
 
                     If Not pParameters Is Nothing Then
-                        oSqlParameter = New SqlParameter
                         For lParam = LBound(pParameters) To UBound(pParameters)
                             oSqlParameter = New SqlParameter
                             oSqlParameter.SqlDbType = pParameters(lParam).spType
@@ -683,7 +682,6 @@ Public Class Library
                         Next
                         oSqlParameter = Nothing
                     End If
-                    lRecordCount = 0
 
                     oSqlDataAdapter.SelectCommand = oSqlCommand
 
@@ -764,7 +762,6 @@ Public Class Library
             Dim oSQLcommand As New SqlClient.SqlCommand()
             Dim recsaffected As Long
             Dim bOK As Boolean
-            Dim lReturnCode As Long
 
             bOK = OpenConnection(oSQLconnection)
 
@@ -778,9 +775,8 @@ Public Class Library
                     oSQLcommand.Connection = oSQLconnection
                     oSQLcommand.CommandTimeout = pTimeout
                     recsaffected = oSQLcommand.ExecuteNonQuery
-                    lReturnCode = recsaffected
 
-                    Return lReturnCode
+                    Return recsaffected
                 Catch oEX As SqlException
                     SetError(oEX.Message)
                     Return -1
@@ -935,15 +931,15 @@ Public Class Library
 
 #Region "Private subs"
 
-        Private Function ClearError() As Boolean
+        Private Sub ClearError()
             bIsErrorEmail = False
             sErrorMessageEmail = ""
-        End Function
+        End Sub
 
-        Private Function SetError(ByVal pErrorMessage As String) As Boolean
+        Private Sub SetError(ByVal pErrorMessage As String)
             bIsErrorEmail = True
             sErrorMessageEmail = pErrorMessage
-        End Function
+        End Sub
 
 #End Region
 
@@ -1149,9 +1145,7 @@ Public Class Library
             ClearError()
 
             Try
-                Dim bFileExists As Boolean = File.Exists(pFilename)
-
-                Return bFileExists
+                Return File.Exists(pFilename)
             Catch ioex As System.IO.FileNotFoundException
                 SetError(ioex.Message)
                 Return False
@@ -1307,19 +1301,19 @@ Public Class Library
                 Return False
             Else
                 Try
-                    Dim CData As XmlNode
-                    Dim CDataText As XmlNode
+                    Dim NewElement As XmlNode
+                    Dim TextNode As XmlNode
                     Dim BaseElement As XmlNode
                     Dim NewAttribute As XmlAttribute
 
                     'Creates the new element
-                    CData = XMLDocument.CreateElement(Node)
+                    NewElement = XMLDocument.CreateElement(Node)
 
                     ' Create a text node with the data value
-                    CDataText = XMLDocument.CreateTextNode(NodeValue)
+                    TextNode = XMLDocument.CreateTextNode(NodeValue)
 
                     ' Append the text to the new element
-                    CData.AppendChild(CDataText)
+                    NewElement.AppendChild(TextNode)
 
                     If ParentNode.Length = 0 Then
                         BaseElement = XMLDocument.DocumentElement
@@ -1328,12 +1322,12 @@ Public Class Library
                     End If
 
                     ' Append the new element to the parent
-                    BaseElement.AppendChild(CData)
+                    BaseElement.AppendChild(NewElement)
 
                     If Attribute.Length > 0 And AttributeValue.Length > 0 Then
                         NewAttribute = XMLDocument.CreateAttribute(Attribute)
                         NewAttribute.Value = AttributeValue
-                        CData.Attributes.Append(NewAttribute)
+                        NewElement.Attributes.Append(NewAttribute)
                     End If
 
                     If SaveAs.Length > 0 Then XMLDocument.Save(SaveAs)
@@ -1408,11 +1402,7 @@ Public Class Library
 
         Public Shared Function GetNodeList(ByVal XMLDocument As XmlDocument, ByVal Node As String) As XmlNodeList
             Try
-                Dim NodeList As XmlNodeList
-
-                NodeList = XMLDocument.GetElementsByTagName(Node)
-
-                Return NodeList
+                Return XMLDocument.GetElementsByTagName(Node)
             Catch ex As Exception
                 Return Nothing
             End Try
@@ -1450,7 +1440,7 @@ Public Class Library
         End Function
 
         Public Shared Function InsertBefore(ByVal Parent As String, _
-                                  ByVal InsertAfterNode As String, _
+                                  ByVal InsertBeforeNode As String, _
                                   ByVal NewNodeName As String, _
                                   ByVal NewNodeValue As String, _
                                   ByRef XMLDocument As XmlDocument) As Boolean
@@ -1464,7 +1454,7 @@ Public Class Library
                 NewNode = XMLDocument.CreateElement(NewNodeName)
                 NewNode.InnerText = NewNodeValue
 
-                BaseElement.InsertBefore(NewNode, BaseElement.Item(InsertAfterNode))
+                BaseElement.InsertBefore(NewNode, BaseElement.Item(InsertBeforeNode))
                 Return True
             Catch ex As Exception
                 Return False

@@ -42,11 +42,10 @@ Module Utility
         Dim lcEmailFrom As String
         Dim lcBcc As String
         Dim lcCondRep As String
-        Dim pcConnStr As String = ConfigurationManager.AppSettings("ConnStr")
         Dim ldsEmail As DataSet
 
         Dim lcCity, lcState, lcZip As String
-        Dim lcItem, lcYear, lcMake, lcModel, lcStyle, lcColor As String
+        Dim lcYear, lcMake, lcModel, lcStyle, lcColor As String
         Dim lcSqlStmt, lcErrMsg, lcCustLastName, lcCustPhoneDay, lcCustPhoneNight, lcCustEmail As String
         Dim lcNewYear, lcNewMake, lcNewModel, lcNewStyle, lcNewColor, lcNewPrice, lcPriceRange As String
         Dim lcVin, lcMiles, leadTransid, currEquip, lcHyperion, lcDealerName, lcCustInfo As String
@@ -325,8 +324,7 @@ Module Utility
 
         ' Rows come ordered by area, then part, because of "order by 1,2".
         For Each objDataRow In lds.Tables(0).Rows
-            lcItem = "   " & Trim(objDataRow("Area").ToString()) & ": " & Trim(objDataRow("Part").ToString) & " - " & Trim(objDataRow("Description").ToString) & vbCrLf
-            lcCustInfo = lcCustInfo & lcItem
+            lcCustInfo = lcCustInfo & "   " & Trim(objDataRow("Area").ToString()) & ": " & Trim(objDataRow("Part").ToString) & " - " & Trim(objDataRow("Description").ToString) & vbCrLf
         Next
         lcCustInfo = lcCustInfo & "New Year:" & lcNewYear & vbCrLf
         lcCustInfo = lcCustInfo & "New Make:" & lcNewMake & vbCrLf
@@ -447,7 +445,7 @@ Module Utility
                 lcOrder = objDataRow("MaxOrder").ToString().Trim()
             Next
             If lcOrder <> "" Then
-                lcOrder = CInt(lcOrder.Trim()) + 1
+                lcOrder = CInt(lcOrder) + 1
             Else
                 lcOrder = "1"
             End If
@@ -639,12 +637,12 @@ Module Utility
     ''' </summary>
     Function str_Repeat(ByVal str_Character As String, Optional ByVal int_Repeat As Integer = 2) As String
         Dim strResult As String
-        Dim strCount As Integer
+        Dim intCount As Integer
 
         strResult = ""
 
 
-        For strCount = 1 To int_Repeat
+        For intCount = 1 To int_Repeat
             strResult &= str_Character
         Next
         str_Repeat = strResult
@@ -680,7 +678,6 @@ Module Utility
     End Function
 
     Function HTTPPost_WebClient(ByVal str_HostURL As String, ByVal str_XMLData As String, ByVal str_UserID As String, ByVal str_Password As String) As String
-        Dim str_Temp As String
         Dim postData As Byte()
         Dim responseData As Byte()
 
@@ -695,9 +692,7 @@ Module Utility
                 objWebClient.Credentials = New System.Net.NetworkCredential(str_UserID, str_Password)
             End If
             responseData = objWebClient.UploadData(str_HostURL, "POST", postData)
-            str_Temp = Encoding.ASCII.GetString(responseData)
-
-            HTTPPost_WebClient = str_Temp
+            HTTPPost_WebClient = Encoding.ASCII.GetString(responseData)
         Catch ex As Exception
             ' Failures come back as text starting with "Error in Post: ", so callers must check
             ' the result for that prefix.
@@ -710,7 +705,6 @@ Module Utility
 
     Public Sub sub_UpdateLeadCopyStatus(ByVal str_Transid As String, ByVal str_DealerID As String)
         Dim loSql As New Library.Sql()
-        Dim pcConnStr As String = ConfigurationManager.AppSettings("ConnStr")
         Dim str_SPUpdateLeadCopyStatus As String
 
         Try
@@ -729,8 +723,8 @@ Module Utility
             ' EmailErrorsTo or a fixed address when that setting is blank.
             Dim loEmail As Library.Email = New Library.Email
             Dim EmailTo As String = IIf(System.Configuration.ConfigurationManager.AppSettings("EmailErrorsTo") = "", "it@company.example", System.Configuration.ConfigurationManager.AppSettings("EmailErrorsTo"))
-            Dim sSubject As String = "LeadPosting() Error while updating new LeadStatus field for transid " & str_Transid & " - " & ex.Message
-            loEmail.SendEmail("Lead Posting Error <leadposting@company.example>", EmailTo, "sub_UpdateLeadCopyStatus() Error", sSubject, "", Library.Email.Format.HTML, "", "")
+            Dim sMessage As String = "LeadPosting() Error while updating new LeadStatus field for transid " & str_Transid & " - " & ex.Message
+            loEmail.SendEmail("Lead Posting Error <leadposting@company.example>", EmailTo, "sub_UpdateLeadCopyStatus() Error", sMessage, "", Library.Email.Format.HTML, "", "")
 
         Finally
             loSql = Nothing
@@ -741,7 +735,6 @@ Module Utility
     Public Sub sub_UndoLeadCopyStatus(ByVal str_Transid As String)
         Dim loSql As New Library.Sql()
         Dim strSql As String
-        Dim pcConnStr As String = ConfigurationManager.AppSettings("ConnStr")
         Try
             ' Status goes back to 1, then the disposition is cleared. If the first call fails the
             ' second is skipped, and the failure is not reported.
@@ -788,7 +781,6 @@ Module Utility
 
     Public Function fnc_GetVisitorID(ByVal strTransid As String) As String
         Dim loSql As New Library.Sql()
-        Dim pcConnStr As String = ConfigurationManager.AppSettings("ConnStr")
         Dim strSql As String
         Dim ds As DataSet
         strSql = "stp_LDPT_GetVisitorId " & QuoteSqlValue(strTransid)
@@ -811,7 +803,6 @@ Module Utility
 
     Public Function fnc_GetTrackingCode(ByVal strTransid As String) As String
         Dim loSql As New Library.Sql()
-        Dim pcConnStr As String = ConfigurationManager.AppSettings("ConnStr")
         Dim strSql As String
         Dim ds As DataSet
         Dim strSite, strArea As String
@@ -863,14 +854,12 @@ Module Utility
         Dim loSql As New Library.Sql
         Dim ldsData As New DataSet
         Dim drow As DataRow
-        Dim sParamData As String = ""
-        Dim intRowAffect As Integer = 0
         Try
             ' The same ping response is saved once for each parameter defined for the dealer.
             ' paramID goes into the statement unquoted, so it must be numeric.
             ldsData = loSql.ReturnDataset("stp_LDS_getCustomParamBydealer '" & Replace(sDealer, "'", "''") & "'", 120)
             For Each drow In ldsData.Tables(0).Rows
-                intRowAffect = loSql.ExecuteSql("stp_LDS_addCustomParamInfo " & drow("paramID") & ",'" & Replace(sPingResp, "'", "''") & "'," & QuoteSqlValue(sTransID), Nothing, CommandType.Text, 120)
+                loSql.ExecuteSql("stp_LDS_addCustomParamInfo " & drow("paramID") & ",'" & Replace(sPingResp, "'", "''") & "'," & QuoteSqlValue(sTransID), Nothing, CommandType.Text, 120)
             Next
         Catch ex As Exception
 
@@ -886,7 +875,6 @@ Module Utility
         Dim ldsDealer As New DataSet
         Dim drow As DataRow
         Dim sParamData As String = ""
-        Dim intRowAffect As Integer = 0
         Try
             ldsDealer = loSql.ReturnDataset("stp_LDS_getCustomParamBydealer '" & Replace(sDealer, "'", "''") & "'", 120)
             ' Values are read only when the dealer has parameters defined. Otherwise the result is
