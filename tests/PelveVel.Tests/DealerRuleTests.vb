@@ -1,5 +1,5 @@
 ''' <summary>
-''' The rules the ping and post jobs rest on, called on the program's own functions.
+''' The rules that pinging and posting rest on, called on the program's own functions.
 ''' </summary>
 Public Class DealerRuleTests
 
